@@ -201,10 +201,10 @@ Module Module1
         LoadSupportFiles()
         ' Busy-waits about two seconds on Timer (seconds since midnight) so the splash stays
         ' visible.
-        Dim sngStartTime As Double = Timer
+        Dim sngStartTime As Double = DateAndTime.Timer
         Dim sngEndTime As Double = sngStartTime + 2
         Do
-        Loop Until Timer >= sngEndTime
+        Loop Until DateAndTime.Timer >= sngEndTime
         sf.lblStatus.Text = "Loading X12N835 field data..."
         Application.DoEvents()
         ImportFile.LoadFieldData(gstrLoadedVersion, gcolFieldData)

@@ -1,13 +1,4 @@
 Partial Module Report
-    ''' <summary>
-    ''' Running totals for the last report built. Each Build call zeroes them first, so they never
-    ''' span two reports.
-    ''' </summary>
-    Private gttlBilled As Decimal
-    Private gttlAllowed As Decimal
-    Private gttlDeduct As Decimal
-    Private gttlCoins As Decimal
-    Private gttlPdProv As Decimal
 
     ''' <summary>
     ''' Builds the denied-line report and returns a Collection of strings: display rows, or export

@@ -17,28 +17,6 @@ Module Codes
 
    Private Const NO_ERROR As Integer = 0
 
-   Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" ( _
-   ByVal lpSectionName As String, _
-   ByVal lpKeyName As String, _
-   ByVal lpDefault As String, _
-   ByVal lpReturnedString As String, _
-   ByVal nSize As Integer, _
-   ByVal lpFileName As String) As Integer
-   Public Declare Function GetPrivateProfileSection Lib "kernel32" Alias "GetPrivateProfileSectionA" ( _
-   ByVal lpAppName As String, _
-   ByVal lpReturnedString As String, _
-   ByVal nSize As Integer, _
-   ByVal lpFileName As String) As Long
-
-   Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" ( _
-   ByVal lpSectionName As String, _
-   ByVal lpKeyName As String, _
-   ByVal lpString As String, _
-   ByVal lpFileName As String) As Long
-   Private Declare Function WNetGetUniversalName Lib "mpr" Alias "WNetGetUniversalNameA" ( _
-         ByVal lpLocalPath As String, ByVal dwInfoLevel As Integer, _
-         ByRef lpBuffer As String, ByRef lpBufferSize As Integer) As Integer
-
    Private Structure UNIVERSAL_NAME_INFO
       Dim lpUniversalName As Long
       Dim buf As Byte()

@@ -1,0 +1,143 @@
+Imports System.Drawing.Printing
+
+''' <summary>
+''' A PrintDocument that prints its DataView as a table: DocumentName as the title in the header
+''' band, one heading per column, one row per DataView row, and the page number in the footer.
+''' Heights and column widths are in inches; rows go on to further pages.
+''' </summary>
+Public Class TabularReport
+    Inherits PrintDocument
+
+    Private m_Columns As New Collection
+    Private m_HeaderHeight As Single
+    Private m_ColHeaderHeight As Single
+    Private m_FooterHeight As Single
+    Private m_DetailFont As Font
+    Private m_DetailBrush As Brush
+    Private m_DataView As DataView
+    Private m_RowIndex As Integer
+    Private m_PageNumber As Integer
+
+    Public Sub ClearColumns()
+        m_Columns.Clear()
+    End Sub
+
+    Public Sub AddColumn(ByVal Column As ColumnInformation)
+        m_Columns.Add(Column)
+    End Sub
+
+    Public Property HeaderHeight() As Single
+        Get
+            Return m_HeaderHeight
+        End Get
+        Set(ByVal Value As Single)
+            m_HeaderHeight = Value
+        End Set
+    End Property
+
+    Public Property ColHeaderHeight() As Single
+        Get
+            Return m_ColHeaderHeight
+        End Get
+        Set(ByVal Value As Single)
+            m_ColHeaderHeight = Value
+        End Set
+    End Property
+
+    Public Property FooterHeight() As Single
+        Get
+            Return m_FooterHeight
+        End Get
+        Set(ByVal Value As Single)
+            m_FooterHeight = Value
+        End Set
+    End Property
+
+    Public Property DetailFont() As Font
+        Get
+            Return m_DetailFont
+        End Get
+        Set(ByVal Value As Font)
+            m_DetailFont = Value
+        End Set
+    End Property
+
+    Public Property DetailBrush() As Brush
+        Get
+            Return m_DetailBrush
+        End Get
+        Set(ByVal Value As Brush)
+            m_DetailBrush = Value
+        End Set
+    End Property
+
+    Public Property DataView() As DataView
+        Get
+            Return m_DataView
+        End Get
+        Set(ByVal Value As DataView)
+            m_DataView = Value
+        End Set
+    End Property
+
+    Protected Overrides Sub OnBeginPrint(ByVal e As PrintEventArgs)
+        MyBase.OnBeginPrint(e)
+        ' Every print or preview starts again at the first row and page.
+        m_RowIndex = 0
+        m_PageNumber = 0
+    End Sub
+
+    ''' <summary>
+    ''' Draws one page. Page coordinates are hundredths of an inch, so inches are multiplied by 100.
+    ''' </summary>
+    Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
+        MyBase.OnPrintPage(e)
+        Dim g As Graphics = e.Graphics
+        Dim bounds As Rectangle = e.MarginBounds
+        Dim col As ColumnInformation
+        Dim x As Single
+        Dim y As Single = bounds.Top
+        Dim rowHeight As Single = m_DetailFont.GetHeight(g)
+        Dim footerTop As Single = bounds.Bottom - m_FooterHeight * 100
+        Dim cellFormat As New StringFormat(StringFormatFlags.NoWrap)
+        cellFormat.Trimming = StringTrimming.Character
+
+        m_PageNumber += 1
+        Dim titleFont As New Font(m_DetailFont.FontFamily, m_DetailFont.Size + 4, FontStyle.Bold)
+        g.DrawString(DocumentName, titleFont, Brushes.Black, bounds.Left, y)
+        y += Math.Max(m_HeaderHeight * 100, titleFont.GetHeight(g))
+
+        ' Column headings
+        x = bounds.Left
+        Dim headHeight As Single = m_ColHeaderHeight * 100
+        For Each col In m_Columns
+            Dim headFont As Font = If(col.HeaderFont, m_DetailFont)
+            headHeight = Math.Max(headHeight, headFont.GetHeight(g))
+            cellFormat.Alignment = col.HdrAlignment
+            g.DrawString(col.HeaderText, headFont, Brushes.Black, New RectangleF(x, y, col.Width * 100, headFont.GetHeight(g)), cellFormat)
+            x += col.Width * 100
+        Next
+        y += headHeight
+        g.DrawLine(Pens.Black, bounds.Left, y, x, y)
+        y += 2
+
+        ' Detail rows, as many as fit above the footer
+        Do While m_DataView IsNot Nothing AndAlso m_RowIndex < m_DataView.Count AndAlso y + rowHeight <= footerTop
+            x = bounds.Left
+            For Each col In m_Columns
+                cellFormat.Alignment = col.Alignment
+                g.DrawString(col.GetString(m_DataView(m_RowIndex)(col.Field)), m_DetailFont, m_DetailBrush, New RectangleF(x, y, col.Width * 100, rowHeight), cellFormat)
+                x += col.Width * 100
+            Next
+            y += rowHeight
+            m_RowIndex += 1
+        Loop
+
+        ' Footer with the page number
+        cellFormat.Alignment = StringAlignment.Center
+        g.DrawString("Page " & m_PageNumber, m_DetailFont, Brushes.Black, New RectangleF(bounds.Left, footerTop, bounds.Width, m_FooterHeight * 100), cellFormat)
+
+        e.HasMorePages = m_DataView IsNot Nothing AndAlso m_RowIndex < m_DataView.Count
+    End Sub
+
+End Class
