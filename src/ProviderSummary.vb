@@ -347,14 +347,15 @@ Friend Class ProviderSummary
             For Each strGroupCode In oClaim.GroupCode
                 i = i + 1
                 ' The match is on the exact string, so a value such as "01" falls to Case Else.
-                ' Example: coinsurance from r is 10.00, and a claim has reason "1" with 5.00 and
-                ' reason "7" with 3.00. Coinsurance becomes 15.00 and the reason code total grows
+                ' Reason "1" is the deductible and "2" the coinsurance, as in map.PopulateClaimTotals.
+                ' Example: deductible from r is 10.00, and a claim has reason "1" with 5.00 and
+                ' reason "7" with 3.00. Deductible becomes 15.00 and the reason code total grows
                 ' by 3.00.
                 Select Case oClaim.GroupReason(i)
                     Case "1"
-                        m_CoInsuranceAmount = m_CoInsuranceAmount + oClaim.GroupReasonAmount(i)
-                    Case "2"
                         m_DeductibleAmount = m_DeductibleAmount + oClaim.GroupReasonAmount(i)
+                    Case "2"
+                        m_CoInsuranceAmount = m_CoInsuranceAmount + oClaim.GroupReasonAmount(i)
                     Case Else
                         m_ReasonCodeAmount = m_ReasonCodeAmount + oClaim.GroupReasonAmount(i)
                 End Select

@@ -395,13 +395,13 @@ Module Search
                 ' the date falls inside its from-to span, both ends inclusive.
                 If JFromDate = JDate Or JToDate = JDate Then
                     srchResult = New SearchResult
+                    ' Header fields first, so the line's amounts replace the claim totals.
+                    Call GetHeaderLevelFields(clm, srchResult)
                     Call GetLineLevelFields(ln, srchResult)
                     srchResult.ClaimIndex = lngClaim
                     srchResult.LineNumber = lngLine
                     blnFound = True
                     blnFoundInClaim = True
-                    'add header fields
-                    Call GetHeaderLevelFields(clm, srchResult)
                     srchResult.RenderingProvID = DetermineID(clm, ln)
                     gcolSearchResults.Add(srchResult)
                     srchResult = Nothing
@@ -673,12 +673,12 @@ Module Search
                 ' "0315". A line matches when its from date or its to date gives the same slice.
                 If DateFromField = FormattedDate Or FromFileDate = FormattedDate Then
                     srchResult = New SearchResult
+                    Call GetHeaderLevelFields(clm, srchResult)
                     Call GetLineLevelFields(ln, srchResult)
                     srchResult.ClaimIndex = lngClaim
                     srchResult.LineNumber = lngLine
                     blnFound = True
                     blnFoundInClaim = True
-                    Call GetHeaderLevelFields(clm, srchResult)
                     srchResult.RenderingProvID = DetermineID(clm, ln)
                     gcolSearchResults.Add(srchResult)
                     srchResult = Nothing

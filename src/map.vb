@@ -935,6 +935,7 @@ Module map
             Case "004010X091A1", "005010X221A1"
 
                 Lin.NumberOfServices = t2
+                Lin.ProcedureCode = ""
                 If t1 = "HC" Then
                     Lin.ProcedureCode = p.CompFields("SVC0102")
                     Lin.ProcedureMod1 = p.CompFields("SVC0103")
