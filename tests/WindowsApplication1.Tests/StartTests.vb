@@ -1,0 +1,72 @@
+Public Class StartTests
+    Private ReadOnly strPathInfo As String = Application.StartupPath & "\PathInfo.ep"
+
+    <Fact>
+    Public Sub WithoutSavedFoldersTheStartFallsBackToTheProgramFolders()
+        File.Delete(strPathInfo)
+        Dim p As New Persist
+        p.GetPathInfo()
+        Assert.Equal(Application.StartupPath & "\Resource\", gstrResourcePath)
+        Assert.Equal(Application.StartupPath & "\Native835\", gstrERAPath)
+    End Sub
+
+    <Fact>
+    Public Sub FoldersSavedInPathEditorAreReadAtTheNextStart()
+        Prepare()
+        Dim strImport As String = gstrDataPath.TrimEnd("/"c)
+        Dim f As New PathEditor
+        f.Show()
+        f.txtImport.Text = strImport
+        f.Save.PerformClick()
+        Try
+            Assert.Equal(strImport & "\", gstrDataPath)
+            gstrDataPath = Nothing
+            Dim p As New Persist
+            p.GetPathInfo()
+            Assert.Equal(strImport & "\", gstrDataPath)
+            Assert.Equal(strImport & "\", p.GetImportPath())
+        Finally
+            File.Delete(strPathInfo)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StartReadsTheLoopTableAndFieldData()
+        Prepare()
+        Assert.Equal({"ST", "N1", "N1", "LX", "CLP", "SVC", "PLB", "SE"}, gstrSeg.Skip(1).Take(8).ToArray())
+        Assert.Equal("1000A", gstrLoopID(2))
+        Assert.Equal("COMPOSITE*", CType(gcolFieldData("SVC0001"), FieldData).Description)
+        Assert.Equal("Procedure Modifier", CType(gcolFieldData("SVC0103"), FieldData).Description)
+        Dim w As frmRemit = ShowMainWindow()
+        Assert.True(w.RefreshRemitList(True, New ProgressBar))
+        Assert.Equal(0, w.lvwRemit.Items.Count)
+    End Sub
+End Class
+
+Public Class PrintRuleTests
+    <Fact>
+    Public Sub LongListPrintsOnSeveralPagesWithEveryRow()
+        Dim lvw As New ListView
+        For Each strHeading As String In {"Name", "ACNT", "ICN", "Billed", "Paid", "From Date", "To Date", "ASG"}
+            lvw.Columns.Add(strHeading & vbNullChar & "S")
+        Next
+        For i As Integer = 1 To 150
+            lvw.Items.Add(New ListViewItem({"NAME" & i, "A" & i, "I" & i, "1.00", "1.00", "01/01/07", "01/01/07", "Y"}))
+        Next
+        Dim report As TabularReport = New Print().SetupReport(lvw, "Claim List")
+        Assert.Equal(150, report.DataView.Count)
+        Assert.True(PageCount(report) >= 3)
+        ' A second print starts again from the first row.
+        Assert.Equal(PageCount(report), PageCount(report))
+    End Sub
+
+    <Fact>
+    Public Sub CodeTextsComeFromCodesIniOrTheDefault()
+        Prepare()
+        Assert.Equal("3", Codes.GetBusinessScenario("50"))
+        Assert.Equal("", Codes.GetBusinessScenario("45") & "")
+        Assert.StartsWith("Deductible amount", Codes.GetCodeVerbage("1"))
+        Assert.StartsWith("ANSI message missing", Codes.GetCodeVerbage("999"))
+        Assert.Contains("Message=Deductible amount." & vbNullChar, Codes.GetCodeSection("1"))
+    End Sub
+End Class
