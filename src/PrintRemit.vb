@@ -1997,7 +1997,7 @@ Class PrintRemit
 
     Public Sub PrintRemitReport()
 
-        Dim pDoc As New PrintDocument
+        Dim pDoc As PrintDocument = PreparePrintDocument()
 
         pDoc.Print()
 

@@ -99,8 +99,6 @@ Public Class TabularReport
         Dim y As Single = bounds.Top
         Dim rowHeight As Single = m_DetailFont.GetHeight(g)
         Dim footerTop As Single = bounds.Bottom - m_FooterHeight * 100
-        Dim cellFormat As New StringFormat(StringFormatFlags.NoWrap)
-        cellFormat.Trimming = StringTrimming.Character
 
         m_PageNumber += 1
         Dim titleFont As New Font(m_DetailFont.FontFamily, m_DetailFont.Size + 4, FontStyle.Bold)
@@ -113,8 +111,7 @@ Public Class TabularReport
         For Each col In m_Columns
             Dim headFont As Font = If(col.HeaderFont, m_DetailFont)
             headHeight = Math.Max(headHeight, headFont.GetHeight(g))
-            cellFormat.Alignment = col.HdrAlignment
-            g.DrawString(col.HeaderText, headFont, Brushes.Black, New RectangleF(x, y, col.Width * 100, headFont.GetHeight(g)), cellFormat)
+            DrawCell(g, col.HeaderText, headFont, Brushes.Black, x, y, col.Width * 100, col.HdrAlignment)
             x += col.Width * 100
         Next
         y += headHeight
@@ -125,8 +122,7 @@ Public Class TabularReport
         Do While m_DataView IsNot Nothing AndAlso m_RowIndex < m_DataView.Count AndAlso y + rowHeight <= footerTop
             x = bounds.Left
             For Each col In m_Columns
-                cellFormat.Alignment = col.Alignment
-                g.DrawString(col.GetString(m_DataView(m_RowIndex)(col.Field)), m_DetailFont, m_DetailBrush, New RectangleF(x, y, col.Width * 100, rowHeight), cellFormat)
+                DrawCell(g, col.GetString(m_DataView(m_RowIndex)(col.Field)), m_DetailFont, m_DetailBrush, x, y, col.Width * 100, col.Alignment)
                 x += col.Width * 100
             Next
             y += rowHeight
@@ -134,10 +130,24 @@ Public Class TabularReport
         Loop
 
         ' Footer with the page number
-        cellFormat.Alignment = StringAlignment.Center
-        g.DrawString("Page " & m_PageNumber, m_DetailFont, Brushes.Black, New RectangleF(bounds.Left, footerTop, bounds.Width, m_FooterHeight * 100), cellFormat)
+        DrawCell(g, "Page " & m_PageNumber, m_DetailFont, Brushes.Black, bounds.Left, footerTop, bounds.Width, StringAlignment.Center)
 
         e.HasMorePages = m_DataView IsNot Nothing AndAlso m_RowIndex < m_DataView.Count
+    End Sub
+
+    ''' <summary>
+    ''' Draws text aligned within a cell of the given width, cut to fit it.
+    ''' </summary>
+    Private Sub DrawCell(ByVal g As Graphics, ByVal strText As String, ByVal fnt As Font, ByVal br As Brush, ByVal x As Single, ByVal y As Single, ByVal sngWidth As Single, ByVal align As StringAlignment)
+        strText = strText & ""
+        Dim sngText As Single = g.MeasureString(strText, fnt).Width
+        Do While sngText > sngWidth And strText <> ""
+            strText = Strings.Left(strText, Len(strText) - 1)
+            sngText = g.MeasureString(strText, fnt).Width
+        Loop
+        If align = StringAlignment.Far Then x += sngWidth - sngText
+        If align = StringAlignment.Center Then x += (sngWidth - sngText) / 2
+        g.DrawString(strText, fnt, br, x, y)
     End Sub
 
 End Class

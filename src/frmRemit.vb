@@ -58,9 +58,26 @@ Public Class frmRemit
         Try
             Dim dlg As New PrintPreviewDialog
             dlg.Document = doc
+            dlg.Size = New Size(900, 700)
+            ' Mono's preview toolbar leaves its first button, Print, without an action.
+            For Each c As Control In dlg.Controls
+                If TypeOf c Is ToolBar Then AddHandler CType(c, ToolBar).ButtonClick, AddressOf PreviewToolBar_ButtonClick
+            Next
             dlg.ShowDialog()
         Catch ex As Exception
             MsgBox("Error encountered while printing." & vbCrLf & "Location : {frmRemit.PreviewDocument}" & vbCrLf & ex.Message)
+        End Try
+    End Sub
+
+    Private Shared Sub PreviewToolBar_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs)
+        Dim bar As ToolBar = CType(sender, ToolBar)
+        If bar.Buttons.IndexOf(e.Button) <> 0 Then Exit Sub
+        Dim doc As PrintDocument = CType(bar.FindForm(), PrintPreviewDialog).Document
+        Try
+            doc.PrintController = New StandardPrintController
+            doc.Print()
+        Catch ex As Exception
+            MsgBox("Error encountered while printing." & vbCrLf & "Location : {frmRemit.PreviewToolBar_ButtonClick}" & vbCrLf & ex.Message)
         End Try
     End Sub
 
