@@ -66,7 +66,6 @@ Module ImportFile
             gstrCompDelim = Mid(strData, 105, 1)
             gstrSegDelim = Mid(strData, 106, 1)
             gstrISARecord = Left(strData, 105)
-            gstrERAFileName = FileName
 
             astrSegments = Split(strData, gstrSegDelim)
             Bar.Maximum = astrSegments.Length
