@@ -38,7 +38,8 @@ Module ImportFile
 
     ''' <summary>
     ''' Imports every remit of an 835 file into gstrDataPath. What can't be taken is added to
-    ''' gcolImportSummary, one line each. Returns False when nothing was imported.
+    ''' gcolImportSummary, one line each. A file that gives a remit is copied as received to
+    ''' gstrERAPath. Returns False when nothing was imported.
     ''' </summary>
     Public Function ReadData(ByVal FileName As String, ByRef Bar As ProgressBar) As Boolean
         Dim strData As String
@@ -127,6 +128,11 @@ Module ImportFile
                     sbRemit = Nothing
                 End If
             Next
+            ' A file that gave at least one remit is kept as received in the Native 835 folder.
+            If bImported Then
+                gstrNativeFileName = gstrERAPath & Path.GetFileName(FileName)
+                File.Copy(FileName, gstrNativeFileName, True)
+            End If
         Catch ex As Exception
             MsgBox("Error encountered while importing a remittance file." & vbCrLf & _
                    "Location : {ImportFile.ReadData}" & vbCrLf & ex.Message)

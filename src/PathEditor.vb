@@ -47,6 +47,14 @@ Public Class PathEditor
     End Sub
 
     ''' <summary>
+    ''' Closed without a save, the dialog leaves in force the folders saved in PathInfo.ep, not those
+    ''' that Save refused.
+    ''' </summary>
+    Private Sub PathEditor_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Me.DialogResult <> DialogResult.OK Then p.GetPathInfo()
+    End Sub
+
+    ''' <summary>
     ''' File names are joined to the folders with no separator, so each folder ends with "\".
     ''' </summary>
     Private Function FolderPath(ByVal strPath As String) As String

@@ -3,7 +3,8 @@ Imports System.Drawing.Printing
 ''' <summary>
 ''' A PrintDocument that prints its DataView as a table: DocumentName as the title in the header
 ''' band, one heading per column, one row per DataView row, and the page number in the footer.
-''' Heights and column widths are in inches; rows go on to further pages.
+''' Heights and column widths are in inches, narrowed in proportion when the columns are wider
+''' together than the margins; rows go on to further pages.
 ''' </summary>
 Public Class TabularReport
     Inherits PrintDocument
@@ -100,6 +101,13 @@ Public Class TabularReport
         Dim rowHeight As Single = m_DetailFont.GetHeight(g)
         Dim footerTop As Single = bounds.Bottom - m_FooterHeight * 100
 
+        ' Columns wider together than the margins are narrowed in proportion to fit them.
+        Dim sngTotal As Single = 0
+        For Each col In m_Columns
+            sngTotal += col.Width * 100
+        Next
+        Dim sngScale As Single = If(sngTotal > bounds.Width, bounds.Width / sngTotal, 1)
+
         m_PageNumber += 1
         Dim titleFont As New Font(m_DetailFont.FontFamily, m_DetailFont.Size + 4, FontStyle.Bold)
         g.DrawString(DocumentName, titleFont, Brushes.Black, bounds.Left, y)
@@ -111,8 +119,8 @@ Public Class TabularReport
         For Each col In m_Columns
             Dim headFont As Font = If(col.HeaderFont, m_DetailFont)
             headHeight = Math.Max(headHeight, headFont.GetHeight(g))
-            DrawCell(g, col.HeaderText, headFont, Brushes.Black, x, y, col.Width * 100, col.HdrAlignment)
-            x += col.Width * 100
+            DrawCell(g, col.HeaderText, headFont, Brushes.Black, x, y, col.Width * 100 * sngScale, col.HdrAlignment)
+            x += col.Width * 100 * sngScale
         Next
         y += headHeight
         g.DrawLine(Pens.Black, bounds.Left, y, x, y)
@@ -122,8 +130,8 @@ Public Class TabularReport
         Do While m_DataView IsNot Nothing AndAlso m_RowIndex < m_DataView.Count AndAlso y + rowHeight <= footerTop
             x = bounds.Left
             For Each col In m_Columns
-                DrawCell(g, col.GetString(m_DataView(m_RowIndex)(col.Field)), m_DetailFont, m_DetailBrush, x, y, col.Width * 100, col.Alignment)
-                x += col.Width * 100
+                DrawCell(g, col.GetString(m_DataView(m_RowIndex)(col.Field)), m_DetailFont, m_DetailBrush, x, y, col.Width * 100 * sngScale, col.Alignment)
+                x += col.Width * 100 * sngScale
             Next
             y += rowHeight
             m_RowIndex += 1

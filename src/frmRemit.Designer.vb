@@ -267,6 +267,7 @@ Partial Class frmRemit
         Me.cboField.Location = New System.Drawing.Point(6, 6)
         Me.cboField.Name = "cboField"
         Me.cboField.Size = New System.Drawing.Size(180, 22)
+        Me.txtValue.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
         Me.txtValue.Location = New System.Drawing.Point(192, 6)
         Me.txtValue.Name = "txtValue"
         Me.txtValue.Size = New System.Drawing.Size(200, 22)

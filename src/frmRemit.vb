@@ -14,6 +14,11 @@ Public Class frmRemit
     Private m_Header As ImportHeader
     Private m_intReport As Integer = -1
     Private m_lvwPrint As ListView
+    ' The print layout of what fills the Search Result list: a search or line-level report, or a
+    ' claim-level report.
+    Private m_strSearchLayout As String = "Search List"
+    ' Set when the checked claims change after the Claim Detail page was filled.
+    Private m_bChecksChanged As Boolean
     Private m_Build As New ListBuild
 
     Public Sub New()
@@ -145,14 +150,10 @@ Public Class frmRemit
     ''' they come from a claim-level report).
     ''' </summary>
     Public Function PrintListDocument() As PrintDocument
+        ' An empty list has nothing to print.
+        If m_lvwPrint.Items.Count = 0 Then Return Nothing
         If m_lvwPrint Is lvwClaims Then Return SetupReport(lvwClaims, "Claim List")
-        If m_lvwPrint Is lvwSearch Then
-            Select Case gstrSearchCriteria
-                Case "COB Claims", "Non COB Claims", "Other Adjustments", "MSP Claims", "Non MSP Claims"
-                    Return SetupReport(lvwSearch, "Claim Lvl Search List")
-            End Select
-            Return SetupReport(lvwSearch, "Search List")
-        End If
+        If m_lvwPrint Is lvwSearch Then Return SetupReport(lvwSearch, m_strSearchLayout)
         Return SetupReport(lvwRemit, "Remit List")
     End Function
 
@@ -240,6 +241,8 @@ Public Class frmRemit
             sb.AppendLine(CodeName(strCode).PadRight(10) & Replace(Codes.GetCodeVerbage(strCode), vbCrLf, " "))
         Next
         rtbDetail.Text = sb.ToString
+        gbPrintGlossary = True
+        m_bChecksChanged = False
         TabControl1.SelectedIndex = CLAIM_DETAIL
     End Sub
 
@@ -262,7 +265,11 @@ Public Class frmRemit
     End Sub
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        If TabControl1.SelectedIndex = CLAIM_DETAIL And rtbDetail.TextLength = 0 Then ShowChosenClaims()
+        If TabControl1.SelectedIndex = CLAIM_DETAIL And (rtbDetail.TextLength = 0 Or m_bChecksChanged) Then ShowChosenClaims()
+    End Sub
+
+    Private Sub lvwClaims_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lvwClaims.ItemChecked
+        m_bChecksChanged = True
     End Sub
 
     ''' <summary>
@@ -344,6 +351,7 @@ Public Class frmRemit
             Case 9 : Search.SearchCARC(strValue)
         End Select
         Cursor.Current = Cursors.Default
+        m_strSearchLayout = "Search List"
         m_lvwPrint = lvwSearch
         TabControl1.SelectedIndex = SEARCH_RESULT
     End Sub
@@ -383,6 +391,8 @@ Public Class frmRemit
             Case 8 : Search.SearchNonMSPClaims()
             Case 9 : Search.SearchOtherAdjustments()
         End Select
+        ' COB Claims and the reports after it list claims, not lines.
+        m_strSearchLayout = If(intReport >= 5, "Claim Lvl Search List", "Search List")
         m_lvwPrint = lvwSearch
         TabControl1.SelectedIndex = SEARCH_RESULT
     End Sub
