@@ -131,7 +131,8 @@ Module ImportFile
             ' A file that gave at least one remit is kept as received in the Native 835 folder.
             If bImported Then
                 gstrNativeFileName = gstrERAPath & Path.GetFileName(FileName)
-                File.Copy(FileName, gstrNativeFileName, True)
+                ' Read whole before writing, so a file imported from that folder stays as it is.
+                File.WriteAllBytes(gstrNativeFileName, File.ReadAllBytes(FileName))
             End If
         Catch ex As Exception
             MsgBox("Error encountered while importing a remittance file." & vbCrLf & _

@@ -98,6 +98,10 @@ Public Class FolderTests
         Assert.Equal(File.ReadAllBytes(DataFolder & "sample835.txt"), File.ReadAllBytes(gstrNativeFileName))
         Assert.False(ImportFile.ReadData(DataFolder & "notx12.txt", New ProgressBar))
         Assert.Single(Directory.GetFiles(gstrERAPath))
+        ' Imported again from the Native 835 folder itself, the file keeps its bytes.
+        File.Delete(Directory.GetFiles(gstrDataPath, "*.X835")(0))
+        Assert.True(ImportFile.ReadData(gstrNativeFileName, New ProgressBar))
+        Assert.Equal(File.ReadAllBytes(DataFolder & "sample835.txt"), File.ReadAllBytes(gstrNativeFileName))
     End Sub
 End Class
 
