@@ -707,8 +707,8 @@ Friend Class ClaimDetail
             MemberAddress = r.CarrierCity & ", " & r.CarrierState & " " & r.CarrierZip
             ProviderHdrName = r.ProviderCity & ", " & r.ProviderState & " " & r.ProviderZip
             ' CheckDate is read as CCYYMMDD: characters 5-6 are the month, 7-8 the day and 1-4 the
-            ' year, giving MM/DD/CCYY. A shorter value fails here and leaves FormattedDate unset.
-            FormattedDate = r.CheckDate.Substring(4, 2) & "/" & r.CheckDate.Substring(6, 2) & "/" & r.CheckDate.Substring(0, 4)
+            ' year, giving MM/DD/CCYY. A shorter value gives only the parts it holds.
+            FormattedDate = Mid(r.CheckDate, 5, 2) & "/" & Mid(r.CheckDate, 7, 2) & "/" & Microsoft.VisualBasic.Left(r.CheckDate, 4)
 
             'Build the Member Remittance
             Guides = Microsoft.VisualBasic.Left(r.CarrierName.PadRight(60), 60) & "MEDICARE".PadLeft(54)
@@ -1074,7 +1074,7 @@ Friend Class ClaimDetail
                     mvarFromDate = Microsoft.VisualBasic.Left(mvarFromDate.PadRight(4), 4)
                     mvarToDate = Microsoft.VisualBasic.Left(mvarToDate.PadRight(6), 6)
 
-                    mvarPlaceOfService = Microsoft.VisualBasic.Left(.PlaceOfService.PadRight(2), 2)
+                    mvarPlaceOfService = Microsoft.VisualBasic.Left((.PlaceOfService & "").PadRight(2), 2)
 
                     ' Three decimals without digit grouping, so 2 prints as "2.000". A string
                     ' passed to String.Format is not changed by the numeric pattern, so the width
@@ -1482,9 +1482,9 @@ skipback:
             End If
 
             ServiceCount = ""
-            ' The original count is shown only when it is non-empty and its text differs from
-            ' SvcCnt, right-aligned in 11 like the main count.
-            If .OrigNumberOfServices > "" And .OrigNumberOfServices <> SvcCnt Then
+            ' The original count is shown only when it is non-empty and differs from SvcCnt,
+            ' right-aligned in 11 like the main count.
+            If .OrigNumberOfServices > "" AndAlso FormatNumber(.OrigNumberOfServices, 3, , , TriState.False) <> Trim(SvcCnt) Then
                 'Load original number of services after the line item.
                 ServiceCount = FormatNumber(.OrigNumberOfServices, 3, , , TriState.False)
                 ServiceCount = String.Format("{0:######0.000}", ServiceCount).PadLeft(11)

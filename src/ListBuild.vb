@@ -59,7 +59,8 @@ Public Class ListBuild
              "Location :ListBuild.BuildRemitList" & vbCrLf & _
              ex.Message & vbCrLf & _
              "File: " & FileNames(i))
-
+      If sr IsNot Nothing Then sr.Close()
+      If Startup = False Then frmProg.Close()
     End Try
   End Function
 
@@ -162,8 +163,10 @@ Public Class ListBuild
       ' Finds the earliest FromDate and latest ToDate across the claim's lines, comparing the
       ' numbers JulianDate returns. The text shown is whatever JulianDate left in tmpFirstServDate
       ' or tmpLastServDate for the winning line. A first date must be below 999999 to be taken.
+      ' The texts start empty for each claim, so a claim without dates shows none.
       tmpFirstDate = 999999
       tmpLastDate = 0
+      tmpFirstServDate = "" : tmpLastServDate = "" : firstServDate = "" : lastServDate = ""
       With c
         For i = 1 To .ClaimLine.Count
           l = .ClaimLine(i)
@@ -210,7 +213,7 @@ Public Class ListBuild
     Dim dLn As String
     ' Index 9 is the Filename column built in BuildRemitListView.
     Dim sampNbr As String = rv.SelectedItems.Item(0).SubItems.Item(9).Text
-    Dim vr As StreamReader = File.OpenText(gstrDataPath & sampNbr)
+    Using vr As StreamReader = File.OpenText(gstrDataPath & sampNbr)
     ' Reads past the header line so that only segment lines are listed below.
     Call h.ReadHeaderRecord(vr)
 
@@ -244,7 +247,7 @@ Public Class ListBuild
       End If
       lv.Items.AddRange(New ListViewItem() {v})
     End While
-    vr.Close()
+    End Using
     lv.EndUpdate()
     lv.Invalidate()
 

@@ -199,12 +199,13 @@ Module Module1
         sf.lblStatus.Text = "Loading support files..."
         Application.DoEvents()
         LoadSupportFiles()
-        ' Busy-waits about two seconds on Timer (seconds since midnight) so the splash stays
-        ' visible.
+        ' Waits about two seconds on Timer (seconds since midnight) so the splash stays visible.
+        ' Timer going back past the start means midnight passed, which also ends the wait.
         Dim sngStartTime As Double = DateAndTime.Timer
         Dim sngEndTime As Double = sngStartTime + 2
         Do
-        Loop Until DateAndTime.Timer >= sngEndTime
+            System.Threading.Thread.Sleep(50)
+        Loop Until DateAndTime.Timer >= sngEndTime Or DateAndTime.Timer < sngStartTime
         sf.lblStatus.Text = "Loading X12N835 field data..."
         Application.DoEvents()
         ImportFile.LoadFieldData(gstrLoadedVersion, gcolFieldData)
@@ -240,9 +241,9 @@ Module Module1
             MsgBox("Auto import function has been aborted." & vbCrLf & "File :" & FileName & " does not exist.")
             Exit Sub
         End If
+        Dim f As New frmProgress
         Try
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            Dim f As New frmProgress
             f.Label1.Text = " Importing electronic remittance(s)..."
             f.Show()
             bReturn = ImportFile.ReadData(FileName, f.ProgressBar1)
@@ -251,6 +252,7 @@ Module Module1
             ' rethrown, and the cursor is reset either way.
             gstrERAFileName = Codes.GetUNC(FileName)
         Catch ex As Exception
+            f.Close()
             MsgBox("An error has occurred during the Auto Import process" & vbCrLf & "Message: " & ex.Message)
         End Try
         System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -300,8 +302,8 @@ Module Module1
         End If
     End Sub
     ''' <summary>
-    ''' Returns True when the folder has no .X835 files. The list view is then left unbuilt, though
-    ''' colRemitList is still assigned. Otherwise it returns False.
+    ''' Returns True when the folder has no .X835 files, or when the list can't be built. The list
+    ''' view is then left unbuilt, though colRemitList is still assigned. Otherwise it returns False.
     ''' </summary>
     Public Function GetRemitList(ByVal folderspec As Object, ByRef lvw As ListView, ByRef colRemitList As Collection, Optional ByVal StartUp As Boolean = False, Optional ByVal StartupBar As System.Windows.Forms.ProgressBar = Nothing) As Boolean
         Cursor.Current = Cursors.WaitCursor
@@ -323,8 +325,10 @@ Module Module1
         Catch ex As Exception
             MsgBox("Encountered an error retrieving remit list. " & vbCrLf & _
                    "{Main:GetRemitList}" & vbCrLf & _
-                   "Message : " & ex.ToString & vbCrLf & vbCrLf & _
-                   "Easy Print will now close.")
+                   "Message : " & ex.ToString)
+            Return True
+        Finally
+            Cursor.Current = Cursors.Default
         End Try
     End Function
     ''' <summary>

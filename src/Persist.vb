@@ -75,12 +75,6 @@ Public Class Persist
             gstrExportPath = objStreamReader.ReadLine
             gstrERAPath = objStreamReader.ReadLine
             objStreamReader.Close()
-            'Update class variables
-            m_ResourcePath = gstrResourcePath
-            m_ImportPath = gstrDataPath
-            m_ArchivePath = gstrArchivePath
-            m_ExportPath = gstrExportPath
-            m_ERAPath = gstrERAPath
         Catch e As Exception
             gstrResourcePath = Application.StartupPath & "\Resource\"
             gstrDataPath = Application.StartupPath & "\Import\"
@@ -115,6 +109,13 @@ Public Class Persist
             gstrERAPath = Application.StartupPath & "\Native835\"
             gstrERAPath = GetUNC(gstrERAPath)
         End If
+
+        'Update class variables
+        m_ResourcePath = gstrResourcePath
+        m_ImportPath = gstrDataPath
+        m_ArchivePath = gstrArchivePath
+        m_ExportPath = gstrExportPath
+        m_ERAPath = gstrERAPath
 
     End Function
 
@@ -159,6 +160,7 @@ Public Class Persist
             objStreamWriter.WriteLine(gstrERAPath)
             objStreamWriter.Close()
         Catch e As Exception
+            MsgBox("Encountered an error saving resource paths." & vbCrLf & "Location : {Persist.WritePathInfo}" & vbCrLf & e.Message)
         End Try
 
     End Function

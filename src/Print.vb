@@ -124,6 +124,7 @@ Public Class Print
             ' Per-print state is reset here. rtbLineCount goes back to 0 only when the last page
             ' finishes.
             pageCount = 0
+            glossaryStart = 0
             rtbText = rtb
             Dim printDoc As PrintDocument
 
@@ -473,8 +474,8 @@ Public Class Print
                 End If
                 ctr += 1
             Loop
-            'Need to return as Long Data Type
-            targetLine = Me.rtbLineCount
+            ' No glossary gives 0, so the next page looks for it again.
+            targetLine = 0
             Return targetLine
 
         End Function
@@ -674,6 +675,8 @@ Public Class Print
             row = rptTable.NewRow
 
             loopCounter = 0
+            ' A row with fewer subitems than columns leaves the rest blank.
+            Array.Clear(cells, 0, cells.Length)
             For Each lvSI In lvItem.SubItems
                 cells(loopCounter) = lvSI.Text
                 loopCounter += 1

@@ -1090,7 +1090,7 @@ Class PrintRemit
         End If
         ' CheckDate must be CCYYMMDD. Example: "CCYYMMDD" becomes "MM/DD/CCYY". The string is also
         ' reused in every page header.
-        CheckDateStr = r.CheckDate.Substring(4, 2) & "/" & r.CheckDate.Substring(6, 2) & "/" & r.CheckDate.Substring(0, 4)
+        CheckDateStr = Mid(r.CheckDate, 5, 2) & "/" & Mid(r.CheckDate, 7, 2) & "/" & Left(r.CheckDate, 4)
         t = Left(r.ProviderAddr1.PadRight(60), 60) & Space(20) & "DATE:" & Space(12) & CheckDateStr
         rptln.Add(t)
         Sub_Ln_Counter = Sub_Ln_Counter + 1
@@ -1150,7 +1150,7 @@ Class PrintRemit
                     LineCounter = LineCounter + 1
                 End If
 
-                If .RemarkCode3 > 0 Then LineCounter = LineCounter + 1
+                If .RemarkCode3 <> "" Then LineCounter = LineCounter + 1
 
                 If .OtherClaimIdInfo.Count > 0 Then
                     LineCounter = LineCounter + .OtherClaimIdInfo.Count
@@ -1288,7 +1288,7 @@ Class PrintRemit
                         mvarFromDate = Left(mvarFromDate.PadRight(4), 4)
                         mvarToDate = Left(mvarToDate.PadRight(6), 6)
 
-                        mvarPlaceOfService = Left(.PlaceOfService.PadRight(2), 2)
+                        mvarPlaceOfService = Left((.PlaceOfService & "").PadRight(2), 2)
                         Dim NumSvcStr As String
                         ' Three decimals with no digit grouping. Example: 2 becomes "2.000",
                         ' right-aligned in 11.
@@ -1793,8 +1793,7 @@ Class PrintRemit
 
     ''' <summary>
     ''' Starts a new page in the row list. The "NEWPAGE" item is a marker that PrintRemitPage
-    ''' consumes and never draws. The counter restarts at 0 and counts only the header rows added
-    ''' here.
+    ''' consumes and never draws. The counter restarts at 0 and counts the rows added here.
     ''' </summary>
     Private Sub PageBreak(ByRef lCounter As Integer, ByRef reportLine As Microsoft.VisualBasic.Collection, ByVal DoClaimHeader As Boolean)
         ' This routine is called when a break is desired to start a new page:
@@ -1838,6 +1837,7 @@ Class PrintRemit
                 reportLine.Add(UnderScore)
                 lnOut = "...Continued"
                 reportLine.Add(lnOut)
+                lCounter = lCounter + 2
             End If
 
         Else
@@ -1846,6 +1846,7 @@ Class PrintRemit
 
             lnOut = "GLOSSARY : GROUP, REASON, MOA, REMARK AND REASON CODES, CORE BUSINESS SCENARIOS  (cont.)"
             reportLine.Add(lnOut)
+            lCounter = lCounter + 2
         End If
 
     End Sub
@@ -1881,9 +1882,8 @@ Class PrintRemit
                 remarks = incMsg
             End If
 
-            ' The original count is shown only when it is present and differs, as a string, from
-            ' SvcCnt.
-            If .OrigNumberOfServices > "" And .OrigNumberOfServices <> SvcCnt Then
+            ' The original count is shown only when it is present and differs from SvcCnt.
+            If .OrigNumberOfServices > "" AndAlso FormatNumber(.OrigNumberOfServices, 3, , , TriState.False) <> Trim(SvcCnt) Then
                 pound = FormatNumber(.OrigNumberOfServices, 3, , , TriState.False)
                 pound = String.Format("{0:######0.000}", pound)
                 pound = pound.PadLeft(11)
@@ -2000,6 +2000,7 @@ Class PrintRemit
         Dim pDoc As PrintDocument = PreparePrintDocument()
 
         pDoc.Print()
+        pDoc.Dispose()
 
     End Sub
 
@@ -2072,6 +2073,7 @@ Class PrintRemit
         Else
             e.HasMorePages = True
         End If
+        printFont.Dispose()
 
     End Sub
 

@@ -207,7 +207,7 @@ Partial Module Report
                     ' needed.
                     cExport.Add(strVals)
 
-                    gttlLines = gttlLines + line
+                    gttlLines = gttlLines + 1
                     ' Totals cover only qualifying lines. The deductible and coinsurance totals
                     ' are the per-line sums, not claim totals.
                     gttlBilled = gttlBilled + x.BilledAmount

@@ -359,7 +359,7 @@ Partial Module Report
 
                     colExportRows.Add(strRow)
 
-                    gttlLines = gttlLines + intCt
+                    gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + l.BilledAmount
                     gttlAllowed = gttlAllowed + l.AllowedAmount
                     gttlCoins = gttlCoins + sngTotAmt
@@ -592,7 +592,7 @@ Partial Module Report
 
                     colExportRows.Add(strRow)
 
-                    gttlLines = gttlLines + intCt
+                    gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + l.BilledAmount
                     gttlAllowed = gttlAllowed + l.AllowedAmount
                     gttlDeduct = gttlDeduct + sngTotAmt

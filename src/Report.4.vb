@@ -118,6 +118,7 @@ Partial Module Report
                     ' CInt rounds FontSize to a whole point size.
                     lineFont = New System.Drawing.Font(thisField.Font, CInt(thisField.FontSize), style)
                     ev.Graphics.DrawString(thisField.Value, lineFont, Brushes.Black, thisField.XPos, yval, New StringFormat())
+                    lineFont.Dispose()
 
                 Next
 
@@ -419,8 +420,13 @@ Partial Module Report
 
             For Each i In exp
                 tmp = i
-                ' Any "*" inside a field value also becomes a comma.
-                tmp = Replace(tmp, "*", ",")
+                ' Any "*" inside a field value also becomes a comma. A field that holds a comma,
+                ' such as "LAST, FIRST", is quoted so that it stays one column.
+                Dim fields() As String = Split(tmp, "*")
+                For k As Integer = 0 To fields.GetUpperBound(0)
+                    If InStr(fields(k), ",") > 0 Then fields(k) = """" & Replace(fields(k), """", """""") & """"
+                Next
+                tmp = Join(fields, ",")
                 sw.WriteLine(tmp)
             Next
 

@@ -83,33 +83,33 @@ Partial Module Report
 					rptLine.Add(P)
 
 					P = New PrintField
-					' PadLeft(7) only pads values shorter than seven characters, so "565.00"
-					' becomes " 565.00". Longer values print at full width and run further right.
-					P.Value = String.Format("{0:$####0.00}", lns(7)).PadLeft(7) 'Billed
+					' PadLeft(7) only pads values shorter than seven characters, so "5.00"
+					' becomes " $5.00". Longer values print at full width and run further right.
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(7))).PadLeft(7) 'Billed
 					P.XPos = 665
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(8)).PadLeft(7) 'Allowed
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(8))).PadLeft(7) 'Allowed
 					P.XPos = 745
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(9)).PadLeft(7) 'Deduct
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(9))).PadLeft(7) 'Deduct
 					P.XPos = 815
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(10)).PadLeft(7) 'Coins
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(10))).PadLeft(7) 'Coins
 					P.XPos = 890
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(11)).PadLeft(7) 'pdprov
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(11))).PadLeft(7) 'pdprov
 					P.XPos = 985
 					P.Format = ""
 					rptLine.Add(P)
@@ -198,8 +198,8 @@ Partial Module Report
 					rptLine.Add(P)
 
 				Case Else
-					' Leaves the function with no value, so it returns Nothing.
-					Exit Function
+					' Any other field count gives an empty collection, so the row prints blank.
+					Return rptLine
 			End Select
 			Return rptLine
 		End Function
@@ -266,6 +266,11 @@ Partial Module Report
 			ln = "Seq #  Prov#/NPI     ACNT # / Name         ICN/MID         Ln#  Service Date(s)   Prod/Serv ID   Billed     Allowed    Deduct      Coins    Pd to Prov"
 			ev.Graphics.DrawString(ln, f8b, Brushes.Black, 5, 160, New StringFormat())
 			'Begin printing the detail lines.
+			f12b.Dispose()
+			f10.Dispose()
+			f8i.Dispose()
+			f8b.Dispose()
+			f8.Dispose()
 		End Sub
 
 		''' <summary>
@@ -287,6 +292,7 @@ Partial Module Report
 			ev.Graphics.DrawString(ln, f8b, Brushes.Black, 880, ypos, New StringFormat())
 			ln = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
 			ev.Graphics.DrawString(ln, f8b, Brushes.Black, 960, ypos, New StringFormat())
+			f8b.Dispose()
 		End Sub
 
 		''' <summary>
@@ -374,6 +380,7 @@ Partial Module Report
 					' FontSize to the nearest whole number, with halves going to even.
 					ft = New Font(P.Font, CInt(P.FontSize), fs)
 					ev.Graphics.DrawString(P.Value, ft, Brushes.Black, P.XPos, y2, New StringFormat())
+					ft.Dispose()
 				Next
 
 				If lineCount = l Then
@@ -469,31 +476,31 @@ Partial Module Report
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(7)).PadLeft(7) 'Billed
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(7))).PadLeft(7) 'Billed
 					P.XPos = 665
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(8)).PadLeft(7) 'Allowed
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(8))).PadLeft(7) 'Allowed
 					P.XPos = 745
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(9)).PadLeft(7) 'Deduct
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(9))).PadLeft(7) 'Deduct
 					P.XPos = 815
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(10)).PadLeft(7) 'Coins
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(10))).PadLeft(7) 'Coins
 					P.XPos = 890
 					P.Format = ""
 					rptLine.Add(P)
 
 					P = New PrintField
-					P.Value = String.Format("{0:$####0.00}", lns(11)).PadLeft(7) 'pdprov
+					P.Value = String.Format("{0:$####0.00}", CDec(lns(11))).PadLeft(7) 'pdprov
 					P.XPos = 985
 					P.Format = ""
 					rptLine.Add(P)
@@ -575,7 +582,7 @@ Partial Module Report
 					rptLine.Add(P)
 
 				Case Else
-					Exit Function
+					Return rptLine
 			End Select
 			Return rptLine
 		End Function
@@ -637,6 +644,11 @@ Partial Module Report
 			' This heading uses the italic font, unlike the bold one in the denied report.
 			ev.Graphics.DrawString(ln, f8i, Brushes.Black, 5, 160, New StringFormat())
 			'Begin printing the detail lines.
+			f12b.Dispose()
+			f10.Dispose()
+			f8i.Dispose()
+			f8b.Dispose()
+			f8.Dispose()
 		End Sub
 
 		Private Sub PrintTotals(ByVal ev As PrintPageEventArgs, ByVal ypos As Single)
@@ -654,6 +666,7 @@ Partial Module Report
 			ev.Graphics.DrawString(ln, f8b, Brushes.Black, 880, ypos, New StringFormat())
 			ln = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
 			ev.Graphics.DrawString(ln, f8b, Brushes.Black, 960, ypos, New StringFormat())
+			f8b.Dispose()
 		End Sub
 
 
@@ -729,6 +742,7 @@ Partial Module Report
 					fs = P.FontStyle
 					ft = New Font(P.Font, CInt(P.FontSize), fs)
 					ev.Graphics.DrawString(P.Value, ft, Brushes.Black, P.XPos, y2, New StringFormat())
+					ft.Dispose()
 				Next
 
 				If lineCount = l Then

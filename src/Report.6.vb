@@ -72,34 +72,34 @@ Partial Module Report
                     pfields.Add(printF)
 
                     printF = New PrintField
-                    ' PadLeft(7) right-aligns short amounts in the column, so "12.50" becomes "
-                    ' 12.50". Text of seven or more characters is left unchanged.
-                    printF.Value = String.Format("{0:$####0.00}", lineA(7)).PadLeft(7)
+                    ' PadLeft(7) right-aligns short amounts in the column, so "2.50" becomes "
+                    ' $2.50". Text of seven or more characters is left unchanged.
+                    printF.Value = String.Format("{0:$####0.00}", CDec(lineA(7))).PadLeft(7)
                     printF.XPos = 665
                     printF.Format = ""
                     pfields.Add(printF)
 
                     printF = New PrintField
-                    printF.Value = String.Format("{0:$####0.00}", lineA(8)).PadLeft(7)
+                    printF.Value = String.Format("{0:$####0.00}", CDec(lineA(8))).PadLeft(7)
                     printF.XPos = 745
                     printF.Format = ""
                     pfields.Add(printF)
 
                     printF = New PrintField
-                    printF.Value = String.Format("{0:$####0.00}", lineA(9)).PadLeft(7)
+                    printF.Value = String.Format("{0:$####0.00}", CDec(lineA(9))).PadLeft(7)
                     printF.XPos = 815
                     printF.Format = ""
                     printF.FontStyle = FontStyle.Bold
                     pfields.Add(printF)
 
                     printF = New PrintField
-                    printF.Value = String.Format("{0:$####0.00}", lineA(10)).PadLeft(7)
+                    printF.Value = String.Format("{0:$####0.00}", CDec(lineA(10))).PadLeft(7)
                     printF.XPos = 890
                     printF.Format = ""
                     pfields.Add(printF)
 
                     printF = New PrintField
-                    printF.Value = String.Format("{0:$####0.00}", lineA(11)).PadLeft(7)
+                    printF.Value = String.Format("{0:$####0.00}", CDec(lineA(11))).PadLeft(7)
                     printF.XPos = 985
                     printF.Format = ""
                     pfields.Add(printF)
@@ -186,10 +186,9 @@ Partial Module Report
                     printF.FontStyle = FontStyle.Bold
                     pfields.Add(printF)
 
-                ' Any other field count leaves the function without a return value, so the caller
-                ' gets Nothing rather than an empty collection.
+                ' Any other field count gives an empty collection, so the row prints blank.
                 Case Else
-                    Exit Function
+                    Return pfields
             End Select
 
             Return pfields
@@ -262,6 +261,11 @@ Partial Module Report
             rhs = "Seq #  Prov#/NPI     ACNT # / Name         ICN/MID         Ln#  Service Date(s)   Prod/Serv ID   Billed     Allowed    Deduct      Coins    Pd to Prov"
             ev.Graphics.DrawString(rhs, printFontDB, Brushes.Black, 5, 160, New StringFormat())
 
+            printFontB.Dispose()
+            printFontN.Dispose()
+            printFontDB.Dispose()
+            printFontH.Dispose()
+            printFontL.Dispose()
         End Sub
 
         Private Sub PrintTotals(ByVal ev As System.Drawing.Printing.PrintPageEventArgs, ByVal ypos As Single)
@@ -287,6 +291,7 @@ Partial Module Report
             s = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
             ev.Graphics.DrawString(s, printFontT, Brushes.Black, 960, ypos, New StringFormat())
 
+            printFontT.Dispose()
         End Sub
 
         ''' <summary>
@@ -384,6 +389,7 @@ Partial Module Report
                     ' row. The size is rounded to a whole number of points by CInt.
                     f = New Font(pfields.Font, CInt(pfields.FontSize), printStyle)
                     ev.Graphics.DrawString(pfields.Value, f, Brushes.Black, pfields.XPos, ypos, New StringFormat())
+                    f.Dispose()
                 Next pfields
 
                 If lineCount = card_total_line Then
@@ -466,31 +472,31 @@ Partial Module Report
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(5)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(5))).PadLeft(7)
                 printF.XPos = 650
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(6)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(6))).PadLeft(7)
                 printF.XPos = 730
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(7)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(7))).PadLeft(7)
                 printF.XPos = 810
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(8)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(8))).PadLeft(7)
                 printF.XPos = 890
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(9)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(9))).PadLeft(7)
                 printF.XPos = 970
                 printF.Format = ""
                 pfields.Add(printF)
@@ -592,6 +598,11 @@ Partial Module Report
             xpos = 970
             ev.Graphics.DrawString(rhs, printFontH, Brushes.Black, xpos, 160, New StringFormat())
 
+            printFontB.Dispose()
+            printFontN.Dispose()
+            printFontDB.Dispose()
+            printFontH.Dispose()
+            printFontL.Dispose()
         End Sub
 
         Private Sub PrintTotals(ByVal ev As System.Drawing.Printing.PrintPageEventArgs, ByVal ypos As Single)
@@ -617,6 +628,7 @@ Partial Module Report
             s = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
             ev.Graphics.DrawString(s, printFontT, Brushes.Black, 970, ypos, New StringFormat())
 
+            printFontT.Dispose()
         End Sub
 
         ''' <summary>
@@ -699,6 +711,7 @@ Partial Module Report
                     printStyle = pfields.FontStyle
                     f = New Font(pfields.Font, CInt(pfields.FontSize), printStyle)
                     ev.Graphics.DrawString(pfields.Value, f, Brushes.Black, pfields.XPos, ypos, New StringFormat())
+                    f.Dispose()
                 Next pfields
 
                 If lineCount = card_total_line Then
@@ -776,31 +789,31 @@ Partial Module Report
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(5)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(5))).PadLeft(7)
                 printF.XPos = 650
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(6)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(6))).PadLeft(7)
                 printF.XPos = 730
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(7)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(7))).PadLeft(7)
                 printF.XPos = 810
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(8)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(8))).PadLeft(7)
                 printF.XPos = 890
                 printF.Format = ""
                 pfields.Add(printF)
 
                 printF = New PrintField
-                printF.Value = String.Format("{0:$####0.00}", lineA(9)).PadLeft(7)
+                printF.Value = String.Format("{0:$####0.00}", CDec(lineA(9))).PadLeft(7)
                 printF.XPos = 970
                 printF.Format = ""
                 pfields.Add(printF)

@@ -97,6 +97,11 @@ Partial Module Report
             line = "Paid"
             xpos = 970
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, xpos, 160, New StringFormat())
+            HeadingFont.Dispose()
+            DateFont.Dispose()
+            BatchFont.Dispose()
+            BoldFont.Dispose()
+            NormFont.Dispose()
         End Sub
 
         ''' <summary>
@@ -123,6 +128,7 @@ Partial Module Report
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, 890, ypos, New StringFormat())
             line = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, 970, ypos, New StringFormat())
+            BoldFont.Dispose()
         End Sub
 
         ''' <summary>
@@ -218,6 +224,7 @@ Partial Module Report
                     Dim FS As System.Drawing.FontStyle = CType(pLine.FontStyle, FontStyle)
                     Dim newFont As New System.Drawing.Font(pLine.Font, CInt(pLine.FontSize), FS)
                     ev.Graphics.DrawString(pLine.Value, newFont, Brushes.Black, pLine.XPos, yPos, New StringFormat())
+                    newFont.Dispose()
                 Next
                 If lineCount = i Then
                     lineCount += 1
@@ -295,33 +302,33 @@ Partial Module Report
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                ' g(5) is a String, so the numeric pattern is not applied and the text is printed
-                ' as it arrives. PadLeft(7) right-aligns it, so "12.5" becomes "   12.5".
-                pLine.Value = String.Format("{0:$####0.00}", g(5)).PadLeft(7)
+                ' g(5) is read as a number for the dollar pattern. PadLeft(7) right-aligns it, so
+                ' "2.5" becomes "  $2.50".
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(5))).PadLeft(7)
                 pLine.XPos = 650
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(6)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(6))).PadLeft(7)
                 pLine.XPos = 730
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(7)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(7))).PadLeft(7)
                 pLine.XPos = 810
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(8)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(8))).PadLeft(7)
                 pLine.XPos = 890
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(9)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(9))).PadLeft(7)
                 pLine.XPos = 970
                 pLine.Format = ""
                 vLine.Add(pLine)
@@ -409,6 +416,11 @@ Partial Module Report
             line = "Paid"
             xpos = 970
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, xpos, 160, New StringFormat())
+            HeadingFont.Dispose()
+            DateFont.Dispose()
+            BatchFont.Dispose()
+            BoldFont.Dispose()
+            NormFont.Dispose()
         End Sub
 
         ''' <summary>
@@ -432,6 +444,7 @@ Partial Module Report
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, 890, ypos, New StringFormat())
             line = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, 970, ypos, New StringFormat())
+            BoldFont.Dispose()
         End Sub
 
         ''' <summary>
@@ -519,6 +532,7 @@ Partial Module Report
                     Dim FS As System.Drawing.FontStyle = CType(pLine.FontStyle, FontStyle)
                     Dim newFont As New System.Drawing.Font(pLine.Font, CInt(pLine.FontSize), FS)
                     ev.Graphics.DrawString(pLine.Value, newFont, Brushes.Black, pLine.XPos, yPos, New StringFormat())
+                    newFont.Dispose()
                 Next
                 If lineCount = i Then
                     lineCount += 1
@@ -592,33 +606,33 @@ Partial Module Report
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                ' The field is a String, so the dollar pattern is not applied. Only the left
-                ' padding to 7 characters takes effect.
-                pLine.Value = String.Format("{0:$####0.00}", g(5)).PadLeft(7)
+                ' The field is read as a number for the dollar pattern, then padded to 7
+                ' characters.
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(5))).PadLeft(7)
                 pLine.XPos = 650
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(6)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(6))).PadLeft(7)
                 pLine.XPos = 730
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(7)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(7))).PadLeft(7)
                 pLine.XPos = 810
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(8)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(8))).PadLeft(7)
                 pLine.XPos = 890
                 pLine.Format = ""
                 vLine.Add(pLine)
 
                 pLine = New PrintField
-                pLine.Value = String.Format("{0:$####0.00}", g(9)).PadLeft(7)
+                pLine.Value = String.Format("{0:$####0.00}", CDec(g(9))).PadLeft(7)
                 pLine.XPos = 970
                 pLine.Format = ""
                 vLine.Add(pLine)
@@ -706,6 +720,11 @@ Partial Module Report
             xpos = 970
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, xpos, 160, New StringFormat())
 
+            HeadingFont.Dispose()
+            DateFont.Dispose()
+            BatchFont.Dispose()
+            BoldFont.Dispose()
+            NormFont.Dispose()
         End Sub
 
         ''' <summary>
@@ -728,6 +747,7 @@ Partial Module Report
             line = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
             ev.Graphics.DrawString(line, BoldFont, Brushes.Black, 970, ypos, New StringFormat())
 
+            BoldFont.Dispose()
         End Sub
 
 

@@ -101,6 +101,7 @@ Partial Module Report
         Dim parmFont As New Font(obj.Font, CInt(obj.FontSize), style)
 
         ev.Graphics.DrawString(obj.Value, parmFont, Brushes.Black, obj.XPos, ypos2, New StringFormat())
+        parmFont.Dispose()
        Next obj
 
 
@@ -147,7 +148,7 @@ Partial Module Report
 
       ' The number of fields picks the layout: 11 fields give a full service line, 5 give a line
       ' with reason and remark codes, and 2 or 3 give codes only. Any other count jumps to
-      ' SkipLine, so the function returns Nothing instead of a collection.
+      ' SkipLine, so the function returns an empty collection and the row prints blank.
       fieldParts = Split(line, "*")
       upper = fieldParts.GetUpperBound(0)
       'now we have an array of the parts
@@ -193,24 +194,24 @@ Partial Module Report
         tmpPF.Format = ""
         pf.Add(tmpPF)
         tmpPF = New PrintField
-        ' PadLeft(7) right-aligns short amounts: "12.50" becomes "  12.50". Values of seven or
+        ' PadLeft(7) right-aligns short amounts: "2.50" becomes "  $2.50". Values of seven or
         ' more characters are left as they are.
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(7)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(7))).PadLeft(7)
         tmpPF.XPos = 680
         tmpPF.Format = ""
         pf.Add(tmpPF)
         tmpPF = New PrintField
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(8)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(8))).PadLeft(7)
         tmpPF.XPos = 775
         tmpPF.Format = ""
         pf.Add(tmpPF)
         tmpPF = New PrintField
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(9)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(9))).PadLeft(7)
         tmpPF.XPos = 865
         tmpPF.Format = ""
         pf.Add(tmpPF)
         tmpPF = New PrintField
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(10)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(10))).PadLeft(7)
         tmpPF.XPos = 970
         tmpPF.Format = ""
         pf.Add(tmpPF)
@@ -303,6 +304,7 @@ Partial Module Report
       Return pf
 
 SkipLine:
+      Return pf
      End Function
 
      '  This procedure prints the header for each page and report
@@ -370,6 +372,11 @@ SkipLine:
       s = "Seq #  Prov#/NPI     ACNT # / Name         ICN/MID         Ln#  Service Date(s)   Prod/Serv ID     Billed       Allowed        Coins      Pd to Prov"
       ev.Graphics.DrawString(s, clmHeadFont, Brushes.Black, 5, 160, New StringFormat())
 
+      headFont.Dispose()
+      dtlFont.Dispose()
+      clmHeadFont.Dispose()
+      clmHeadFontBold.Dispose()
+      clmCellFont.Dispose()
      End Sub
 
      Private Sub PrintTotals(ByVal ev As PrintPageEventArgs, ByVal ypos As Single)
@@ -389,6 +396,7 @@ SkipLine:
       ev.Graphics.DrawString(line, totFont, Brushes.Black, 865, ypos, New StringFormat())
       line = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
       ev.Graphics.DrawString(line, totFont, Brushes.Black, 955, ypos, New StringFormat())
+      totFont.Dispose()
      End Sub 'end PrintTotals
 
      ''' <summary>
@@ -477,6 +485,7 @@ SkipLine:
         Dim parmFont As New Font(obj.Font, CInt(obj.FontSize), style)
 
         ev.Graphics.DrawString(obj.Value, parmFont, Brushes.Black, obj.XPos, ypos2, New StringFormat())
+        parmFont.Dispose()
        Next obj
 
 
@@ -557,24 +566,24 @@ SkipLine:
         tmpPF = New PrintField
         ' The amount columns here (665, 745, 815, 985) follow this heading's Billed, Allowed,
         ' Deduct and Pd to Prov spacing, not the coinsurance positions.
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(7)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(7))).PadLeft(7)
         tmpPF.XPos = 665
         tmpPF.Format = ""
         pf.Add(tmpPF)
         tmpPF = New PrintField
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(8)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(8))).PadLeft(7)
         tmpPF.XPos = 745
         tmpPF.Format = ""
         pf.Add(tmpPF)
         tmpPF = New PrintField
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(9)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(9))).PadLeft(7)
         tmpPF.XPos = 815
         tmpPF.Format = ""
         ' Only field 9 of the full line is bold in this report.
         tmpPF.FontStyle = FontStyle.Bold
         pf.Add(tmpPF)
         tmpPF = New PrintField
-        tmpPF.Value = String.Format("{0:$####0.00}", fieldParts(10)).PadLeft(7)
+        tmpPF.Value = String.Format("{0:$####0.00}", CDec(fieldParts(10))).PadLeft(7)
         tmpPF.XPos = 985
         tmpPF.Format = ""
         pf.Add(tmpPF)
@@ -661,6 +670,7 @@ SkipLine:
       Return pf
 
 SkipLine:
+      Return pf
      End Function
 
      '  This procedure prints the header for each page and report
@@ -724,6 +734,11 @@ SkipLine:
       s = "Seq #  Prov#/NPI     ACNT # / Name         ICN/MID         Ln#  Service Date(s)   Prod/Serv ID   Billed     Allowed    Deduct               Pd to Prov"
       ev.Graphics.DrawString(s, clmHeadFont, Brushes.Black, 5, 160, New StringFormat())
 
+      headFont.Dispose()
+      dtlFont.Dispose()
+      clmHeadFont.Dispose()
+      clmHeadFontBold.Dispose()
+      clmCellFont.Dispose()
      End Sub
 
      Private Sub PrintTotals(ByVal ev As PrintPageEventArgs, ByVal ypos As Single)
@@ -743,6 +758,7 @@ SkipLine:
       ev.Graphics.DrawString(line, totFont, Brushes.Black, 800, ypos, New StringFormat())
       line = String.Format("{0:######0.00}", gttlPdProv).PadLeft(7)
       ev.Graphics.DrawString(line, totFont, Brushes.Black, 960, ypos, New StringFormat())
+      totFont.Dispose()
      End Sub 'end PrintTotals
 
 
@@ -829,6 +845,7 @@ SkipLine:
         Dim parmFont As New Font(obj.Font, CInt(obj.FontSize), style)
 
         ev.Graphics.DrawString(obj.Value, parmFont, Brushes.Black, obj.XPos, ypos2, New StringFormat())
+        parmFont.Dispose()
        Next obj
 
 

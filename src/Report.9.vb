@@ -144,8 +144,8 @@ Partial Module Report
 
                 pf = New PrintField()
                 ' PadLeft(9) right-aligns the amount in nine characters, so "12.50" becomes "
-                ' 12.50".
-                pf.Value = String.Format("{0:$####0.00}", flds(5)).PadLeft(9)
+                ' $12.50".
+                pf.Value = String.Format("{0:$####0.00}", CDec(flds(5))).PadLeft(9)
                 pf.XPos = 760
                 pf.Format = ""
                 pf.FontStyle = FontStyle.Bold
@@ -160,7 +160,7 @@ Partial Module Report
 
             ElseIf (ub = 1) Then
                 pf = New PrintField()
-                pf.Value = String.Format("{0:$####0.00}", flds(0)).PadLeft(9)
+                pf.Value = String.Format("{0:$####0.00}", CDec(flds(0))).PadLeft(9)
                 pf.XPos = 760
                 pf.Format = ""
                 pf.FontStyle = FontStyle.Bold
@@ -238,6 +238,11 @@ Partial Module Report
             txt = "Seq#     Name                         ACNT#                  MID           ICN                 Adjustment        Description"
             ev.Graphics.DrawString(txt, val, Brushes.Black, 105, 160, New StringFormat())
 
+            ff.Dispose()
+            dr.Dispose()
+            lbl.Dispose()
+            val.Dispose()
+            print.Dispose()
         End Sub
         Private Sub PrintTotals(ByVal ev As PrintPageEventArgs, ByVal ypos As Single)
             Dim ff As Font = New Font("Courier New", 8, FontStyle.Bold)
@@ -246,6 +251,7 @@ Partial Module Report
             ' 28. printFont must be set before this runs.
             ypos = ypos + (printFont.GetHeight(ev.Graphics) + 2) * 2
 
+            ff.Dispose()
         End Sub 'PrintTotals
         Dim lineCount As Long = 1
         Dim c() As Integer = {0, 1, 10, 20, 30, 50}

@@ -153,7 +153,7 @@ Partial Module Report
                     c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProceudreMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
                     colExp.Add(prov)
 
-                    gttlLines = gttlLines + lnNum
+                    gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + n.BilledAmount
                     gttlAllowed = gttlAllowed + n.AllowedAmount
                     gttlDeduct = gttlDeduct + ttlDed
@@ -312,7 +312,7 @@ Partial Module Report
                     c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProceudreMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
                     colExp.Add(prov)
 
-                    gttlLines = gttlLines + lnNum
+                    gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + n.BilledAmount
                     gttlAllowed = gttlAllowed + n.AllowedAmount
                     gttlDeduct = gttlDeduct + ttlDed

@@ -611,7 +611,7 @@ Module Search
 
                     Else
                         'call error routine and display incorrect input msg 
-                        Call DisplayErrorMsg(2)
+                        Call DisplayErrorMsg(5)
                         Exit Sub
                     End If
                 Else
@@ -913,9 +913,7 @@ Module Search
                         'Do not include missing NDCs 
                         If ln.NDC.ToUpper = "" Then
                             blnFound = False
-                        End If
-
-                        If ln.NDC.ToUpper = NDC Then
+                        ElseIf ln.NDC.ToUpper = NDC Then
                             blnFound = True
 
                         End If
@@ -1304,7 +1302,7 @@ Module Search
                     End If
                     If blnFound Then
                         Try
-                            gcolSearchResultClaims.Add(intGroup, CStr(intGroup))
+                            gcolSearchResultClaims.Add(lngClaim, CStr(lngClaim))
                         Catch ex As Exception
                         End Try
                         gstrSearchCriteria = "Search Field  = CARC" & _
@@ -1356,7 +1354,7 @@ Module Search
 
                         If blnFound Then
                             Try
-                                gcolSearchResultClaims.Add(intGroup, CStr(intGroup))
+                                gcolSearchResultClaims.Add(lngClaim, CStr(lngClaim))
                             Catch ex As Exception
                             End Try
                             'Set up search criteria description 

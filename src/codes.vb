@@ -38,10 +38,9 @@ Module Codes
       ins = Len(tstr)
       outs = 0
       outs = GetPrivateProfileString(lpSectionName, lpKeyName, Defaultvalue, tstr, ins, inifile)
-      ' A "Scenario" key is trimmed even when nothing comes back, so a missing scenario yields an
-      ' empty string.
-      If outs > 0 Or lpKeyName = "Scenario" Then
-         tstr = Left$(tstr, outs)
+      ' The buffer is always trimmed to the count, so a missing or empty key yields an empty string.
+      tstr = Left$(tstr, outs)
+      If outs > 0 Then
          ' These four replacements cover every case mix of the tag: BR, br, Br and bR.
          tstr = Replace(tstr, "<BR>", vbCrLf)
          tstr = Replace(tstr, "<br>", vbCrLf)
@@ -75,8 +74,7 @@ Module Codes
       Dim defaultvalue As String
       Dim scenario As String = ""
 
-      ' The default is empty, so a code with no scenario returns "" through the "Scenario" branch
-      ' of ProfileGetItem.
+      ' The default is empty, so a code with no scenario returns "".
       defaultvalue = ""
       scenario = ProfileGetItem(code, sectkey, defaultvalue, mypath)
 

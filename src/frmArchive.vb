@@ -90,6 +90,8 @@ Public Class frmArchive
                 & "Destination folder : " & gstrArchivePath & vbNewLine _
                 & "Location: {frmArchive:Archive_Click}" & vbNewLine _
                 & "Message : " & ex.Message)
+                ' Files moved before the failure have left the data folder too.
+                If intLoop > 0 Then gstrCurrentRemitTag = "" : gbRefresh = True : gbRefreshDetail = True : gbRefreshProviderSummary = True : gbRefreshSegmentData = True
                 Panel4.Visible = False
             End Try
 

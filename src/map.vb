@@ -391,7 +391,7 @@ Module map
                                 If Len(Lin.HCPI3) > 0 Then
                                     If Len(Lin.HCPI4) > 0 Then
                                         If Len(Lin.HCPI5) > 0 Then
-                                            End
+                                            ' A sixth 0K reference has no slot and is passed over.
                                         Else
                                             Lin.HCPI5 = strValue
                                         End If

@@ -68,6 +68,23 @@ Public Class RemitTests
     End Sub
 
     <Fact>
+    Public Sub LinesAndClaimsWithoutPlaceOrDatesShowNoneOfTheOnesBefore()
+        Prepare()
+        Dim strFile As String = Path.Combine(gstrExportPath, "lu.txt")
+        File.WriteAllText(strFile, File.ReadAllText(DataFolder & "sample835.txt").Replace("REF*6R*LINE001~", "REF*LU*11~" & vbLf & "REF*6R*LINE001~").Replace("DTM*472*20061210~" & vbLf, ""))
+        Assert.True(ImportFile.ReadData(strFile, New ProgressBar))
+        Dim w As frmRemit = ShowMainWindow()
+        w.RefreshRemitList(True, New ProgressBar)
+        w.lvwRemit.Items(0).Selected = True
+        Assert.Equal({"12/05/2006", ""}, ColumnTexts(w.lvwClaims, 5).Skip(1).Take(2).ToArray())
+        Dim colIndexes As New Collection
+        colIndexes.Add(1)
+        w.ShowClaimDetail(colIndexes)
+        Assert.Contains("120106 11 ", w.rtbDetail.Text)
+        Assert.DoesNotContain("120206 11 ", w.rtbDetail.Text)
+    End Sub
+
+    <Fact>
     Public Sub ProviderSummaryShowsTotalsAndPrints()
         Dim w As frmRemit = OpenSample()
         Assert.Contains("1987654321", w.rtbSummary.Text)

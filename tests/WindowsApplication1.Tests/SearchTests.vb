@@ -19,6 +19,7 @@ Public Class SearchTests
         Assert.Equal({"ICN0003"}, Found(w, 7, "12345", SearchOptions.BeginsWith))
         Assert.Equal({"ICN0002"}, Found(w, 8, "PROV222"))
         Assert.Equal({"ICN0001", "ICN0002", "ICN0004"}, Found(w, 9, "45"))
+        Assert.Equal({1, 2, 4}, gcolSearchResultClaims.Cast(Of Object)().Select(Function(o) CInt(o)).ToArray())
         Assert.Equal("GRPCD", Split(w.lvwSearch.Columns(11).Text, vbNullChar)(0))
     End Sub
 
@@ -63,6 +64,18 @@ Public Class ReportTests
             Assert.NotEmpty(rows)
             Assert.Contains(Split(expected(i), " ")(0), String.Join(vbLf, rows))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ReportRowsShowDollarAmountsAndAnOddRowPrintsBlank()
+        OpenSample()
+        Dim rows As New Collection
+        rows.Add("")
+        Dim doc As New Report.CoInsuranceLinesPrint(rows)
+        Assert.Equal(1, PageCount(doc.PrintCoInsuranceLines()))
+        Dim fields As Collection = GetType(Report.CoInsuranceLinesPrint).GetMethod("FormatPrintLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc, {"00001*PROV111*PCN1001*ICN0001*01*12/01/06-12/01/06*99213*100.00*64.00*10.00*6.00"})
+        Assert.Equal("$100.00", CType(fields(8), Report.PrintField).Value)
+        Assert.Equal("  $6.00", CType(fields(11), Report.PrintField).Value)
     End Sub
 
     <Fact>

@@ -8,6 +8,7 @@ Public Class StartTests
         p.GetPathInfo()
         Assert.Equal(Application.StartupPath & "\Resource\", gstrResourcePath)
         Assert.Equal(Application.StartupPath & "\Native835\", gstrERAPath)
+        Assert.Equal(gstrERAPath, p.GetERAPath())
     End Sub
 
     <Fact>
@@ -53,8 +54,11 @@ Public Class PrintRuleTests
         For i As Integer = 1 To 150
             lvw.Items.Add(New ListViewItem({"NAME" & i, "A" & i, "I" & i, "1.00", "1.00", "01/01/07", "01/01/07", "Y"}))
         Next
+        ' A row with fewer cells leaves the rest blank, not the row above's.
+        lvw.Items.Add(New ListViewItem({"SHORT"}))
         Dim report As TabularReport = New Print().SetupReport(lvw, "Claim List")
-        Assert.Equal(150, report.DataView.Count)
+        Assert.Equal(151, report.DataView.Count)
+        Assert.True(IsDBNull(report.DataView(150)(1)))
         Assert.True(PageCount(report) >= 3)
         ' A second print starts again from the first row.
         Assert.Equal(PageCount(report), PageCount(report))
@@ -65,6 +69,7 @@ Public Class PrintRuleTests
         Prepare()
         Assert.Equal("3", Codes.GetBusinessScenario("50"))
         Assert.Equal("", Codes.GetBusinessScenario("45") & "")
+        Assert.Equal("", Codes.GetBusinessScenario("45", "Other"))
         Assert.StartsWith("Deductible amount", Codes.GetCodeVerbage("1"))
         Assert.StartsWith("ANSI message missing", Codes.GetCodeVerbage("999"))
         Assert.Contains("Message=Deductible amount." & vbNullChar, Codes.GetCodeSection("1"))
