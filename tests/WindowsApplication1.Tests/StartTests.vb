@@ -65,6 +65,20 @@ Public Class PrintRuleTests
     End Sub
 
     <Fact>
+    Public Sub ClaimDetailWithoutGlossaryBreaksEveryPageAtAClaim()
+        OpenSample()
+        ' Ten claims of 31 rows: each page ends before the claim that would not fit on it.
+        Dim rtb As New RichTextBox
+        rtb.Lines = Enumerable.Range(0, 310).Select(Function(i) If(i Mod 31 = 0, "REND-PROV " & i, "row " & i)).ToArray()
+        gbPrintGlossary = True
+        Try
+            Assert.Equal(5, PageCount(New Print.ClaimDetailPrint().PrintDetail(rtb)))
+        Finally
+            gbPrintGlossary = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CodeTextsComeFromCodesIniOrTheDefault()
         Prepare()
         Assert.Equal("3", Codes.GetBusinessScenario("50"))
