@@ -908,16 +908,16 @@ Friend Class ClaimDetail
             mvarFormattedName = Microsoft.VisualBasic.Left(Guides.PadRight(22), 22) & " "
 
             'MID:
-            mvarPatientMID = Microsoft.VisualBasic.Left(Claim.PatientMID.PadRight(12), 12) & " "
+            mvarPatientMID = Microsoft.VisualBasic.Left((Claim.PatientMID & "").PadRight(12), 12) & " "
 
             'ACNT:
-            mvarPatientControlNumber = Microsoft.VisualBasic.Left(Claim.PatientControlNumber.PadRight(20), 20) & " "
+            mvarPatientControlNumber = Microsoft.VisualBasic.Left((Claim.PatientControlNumber & "").PadRight(20), 20) & " "
 
             'ICN:
-            mvarClaimControlNumber = Microsoft.VisualBasic.Left(Claim.ClaimControlNumber.PadRight(14), 14) & " "
+            mvarClaimControlNumber = Microsoft.VisualBasic.Left((Claim.ClaimControlNumber & "").PadRight(14), 14) & " "
 
             'ASG:
-            mvarASG = Microsoft.VisualBasic.Left(Claim.ASG.PadRight(3), 3)
+            mvarASG = Microsoft.VisualBasic.Left((Claim.ASG & "").PadRight(3), 3)
 
             'MOA:
             'First Remark Code and Description

@@ -1187,10 +1187,10 @@ Class PrintRemit
                 ' Each field is padded and then truncated to a fixed width, so longer values are
                 ' cut off and the MID/ACNT/ICN/ASG/MOA labels stay in fixed columns.
                 mvarFormattedName = Left(t.PadRight(22), 22) & " "
-                mvarPatientMID = Left(.PatientMID.PadRight(12), 12) & " "
-                mvarPatientControlNumber = Left(.PatientControlNumber.PadRight(20), 20) & " "
-                mvarClaimControlNumber = Left(.ClaimControlNumber.PadRight(14), 14) & " "
-                mvarASG = .ASG.PadRight(3)
+                mvarPatientMID = Left((.PatientMID & "").PadRight(12), 12) & " "
+                mvarPatientControlNumber = Left((.PatientControlNumber & "").PadRight(20), 20) & " "
+                mvarClaimControlNumber = Left((.ClaimControlNumber & "").PadRight(14), 14) & " "
+                mvarASG = (.ASG & "").PadRight(3)
                 mvarRemarkCode1 = ""
                 mvarRemarkCode2 = ""
 

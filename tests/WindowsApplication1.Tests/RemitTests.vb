@@ -68,10 +68,10 @@ Public Class RemitTests
     End Sub
 
     <Fact>
-    Public Sub LinesAndClaimsWithoutPlaceOrDatesShowNoneOfTheOnesBefore()
+    Public Sub LinesAndClaimsWithoutPlaceDatesOrMIDShowNoneOfTheOnesBefore()
         Prepare()
         Dim strFile As String = Path.Combine(gstrExportPath, "lu.txt")
-        File.WriteAllText(strFile, File.ReadAllText(DataFolder & "sample835.txt").Replace("REF*6R*LINE001~", "REF*LU*11~" & vbLf & "REF*6R*LINE001~").Replace("DTM*472*20061210~" & vbLf, ""))
+        File.WriteAllText(strFile, File.ReadAllText(DataFolder & "sample835.txt").Replace("REF*6R*LINE001~", "REF*LU*11~" & vbLf & "REF*6R*LINE001~").Replace("DTM*472*20061210~" & vbLf, "").Replace("JANE****HN*222334444B", "JANE"))
         Assert.True(ImportFile.ReadData(strFile, New ProgressBar))
         Dim w As frmRemit = ShowMainWindow()
         w.RefreshRemitList(True, New ProgressBar)
@@ -79,7 +79,9 @@ Public Class RemitTests
         Assert.Equal({"12/05/2006", ""}, ColumnTexts(w.lvwClaims, 5).Skip(1).Take(2).ToArray())
         Dim colIndexes As New Collection
         colIndexes.Add(1)
+        colIndexes.Add(2)
         w.ShowClaimDetail(colIndexes)
+        Assert.Single(Split(w.rtbDetail.Text, "111223333A").Skip(1))
         Assert.Contains("120106 11 ", w.rtbDetail.Text)
         Assert.DoesNotContain("120206 11 ", w.rtbDetail.Text)
     End Sub
