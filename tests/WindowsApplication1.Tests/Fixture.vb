@@ -27,11 +27,13 @@ Module Fixture
     End Sub
 
     ''' <summary>
-    ''' The sample remit imported and opened in a main window.
+    ''' The sample remit, or the given text of a remit, imported and opened in a main window.
     ''' </summary>
-    Public Function OpenSample() As frmRemit
+    Public Function OpenSample(Optional ByVal strText As String = Nothing) As frmRemit
         Prepare()
-        Assert.True(ImportFile.ReadData(DataFolder & "sample835.txt", New ProgressBar))
+        Dim strFile As String = DataFolder & "sample835.txt"
+        If strText IsNot Nothing Then strFile = Path.Combine(gstrExportPath, "remit.txt") : File.WriteAllText(strFile, strText)
+        Assert.True(ImportFile.ReadData(strFile, New ProgressBar))
         Dim w As frmRemit = ShowMainWindow()
         Assert.False(w.RefreshRemitList(True, New ProgressBar))
         w.lvwRemit.Items(0).Selected = True

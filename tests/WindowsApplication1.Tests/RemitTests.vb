@@ -69,13 +69,7 @@ Public Class RemitTests
 
     <Fact>
     Public Sub LinesAndClaimsWithoutPlaceDatesOrMIDShowNoneOfTheOnesBefore()
-        Prepare()
-        Dim strFile As String = Path.Combine(gstrExportPath, "lu.txt")
-        File.WriteAllText(strFile, File.ReadAllText(DataFolder & "sample835.txt").Replace("REF*6R*LINE001~", "REF*LU*11~" & vbLf & "REF*6R*LINE001~").Replace("DTM*472*20061210~" & vbLf, "").Replace("JANE****HN*222334444B", "JANE"))
-        Assert.True(ImportFile.ReadData(strFile, New ProgressBar))
-        Dim w As frmRemit = ShowMainWindow()
-        w.RefreshRemitList(True, New ProgressBar)
-        w.lvwRemit.Items(0).Selected = True
+        Dim w As frmRemit = OpenSample(File.ReadAllText(DataFolder & "sample835.txt").Replace("REF*6R*LINE001~", "REF*LU*11~" & vbLf & "REF*6R*LINE001~").Replace("DTM*472*20061210~" & vbLf, "").Replace("JANE****HN*222334444B", "JANE"))
         Assert.Equal({"12/05/2006", ""}, ColumnTexts(w.lvwClaims, 5).Skip(1).Take(2).ToArray())
         Dim colIndexes As New Collection
         colIndexes.Add(1)
