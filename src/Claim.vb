@@ -59,7 +59,7 @@ Class Claim
     ''' Despite the Sum notes, none of these totals is computed in this class. DumpFields prints
     ''' whatever the caller assigned, and a Decimal never set stays 0.
     ''' </summary>
-    Private mvarPatientResponsiblity As Decimal       'Sum CAS*PR
+    Private mvarPatientResponsibility As Decimal       'Sum CAS*PR
     Private mvarTotalBilledAmount As Decimal         'Sum SVC-2
     Private mvarTotalAllowedAmount As Decimal        'Sum SVC-3
     Private mvarTotalDeductAmount As Decimal         'Sum CAS*PR/2 and SVC-5 if SVC01="I"
@@ -275,18 +275,18 @@ Class Claim
         End Set
     End Property
 
-    Public Property PatientResponsiblity() As Decimal
+    Public Property PatientResponsibility() As Decimal
 
         Get
             'used when retrieving value of a property, on the right side of an assignment.
-            'Syntax: Debug.Print X.PatientResponsiblity
-            PatientResponsiblity = mvarPatientResponsiblity
+            'Syntax: Debug.Print X.PatientResponsibility
+            PatientResponsibility = mvarPatientResponsibility
         End Get
         Set(ByVal Value As Decimal)
 
             'used when assigning a value to the property, on the left side of an assignment.
-            'Syntax: X.PatientResponsiblity = 5
-            mvarPatientResponsiblity = Value
+            'Syntax: X.PatientResponsibility = 5
+            mvarPatientResponsibility = Value
         End Set
     End Property
 
@@ -802,7 +802,7 @@ Class Claim
         ' A Decimal joined with & is converted using the current culture. The decimal separator
         ' therefore follows the machine settings. Scale is kept as stored: 12.5 prints "12.5",
         ' 12.50 prints "12.50", and a total that was never set prints "0".
-        DumpFields = DumpFields & "Patient Responsibility Amount      : " & mvarPatientResponsiblity & strCRLF
+        DumpFields = DumpFields & "Patient Responsibility Amount      : " & mvarPatientResponsibility & strCRLF
         DumpFields = DumpFields & "Total Billed Amount                : " & mvarTotalBilledAmount & strCRLF
         DumpFields = DumpFields & "Total Allowed Amount               : " & mvarTotalAllowedAmount & strCRLF
         DumpFields = DumpFields & "Total Deductible Amount            : " & mvarTotalDeductAmount & strCRLF

@@ -1092,7 +1092,7 @@ Friend Class ClaimDetail
                         mvarProcedureMod1 = String.Format("{0:##}", .ProcedureMod1).PadLeft(2)
                         mvarProcedureMod2 = String.Format("{0:##}", .ProcedureMod2).PadLeft(2)
                         mvarProcedureMod3 = String.Format("{0:##}", .ProcedureMod3).PadLeft(2)
-                        mvarProcedureMod4 = String.Format("{0:##}", .ProceudreMod4).PadLeft(2)
+                        mvarProcedureMod4 = String.Format("{0:##}", .ProcedureMod4).PadLeft(2)
                         mvarProcMod = mvarProcedureCode & mvarProcedureMod1 & mvarProcedureMod2 & mvarProcedureMod3 & mvarProcedureMod4
                         mvarProcMod = String.Format(mvarProcMod.PadRight(14))
                     End If
@@ -1318,7 +1318,7 @@ Friend Class ClaimDetail
             '*  ACE-49  Defect 212                                                       *
             '*20091106 -added placement of Claim Level Corrected COB Details to output *
             '*****************************************************************************
-            mvarPatientResponsibility = String.Format("{0:#######0.00}", .PatientResponsiblity).PadLeft(11)
+            mvarPatientResponsibility = String.Format("{0:#######0.00}", .PatientResponsibility).PadLeft(11)
             mvarTotalGroupCDAmount = String.Format("{0:#######0.00}", .TotalGroupCDAmount).PadLeft(11)
             mvarTotalBilledAmount = String.Format("{0:#######0.00}", TotalBilled).PadLeft(11)
             mvarTotalAllowedAmount = String.Format("{0:#######0.00}", TotalAllowed).PadLeft(11)

@@ -207,9 +207,9 @@ Class Ln
     ''' <summary>
     ''' Backs the fourth procedure modifier printed by DumpFields.
     ''' </summary>
-    Public Property ProceudreMod4() As String
+    Public Property ProcedureMod4() As String
         Get
-            ProceudreMod4 = mvarProcedureMod4
+            ProcedureMod4 = mvarProcedureMod4
         End Get
         Set(ByVal Value As String)
             mvarProcedureMod4 = Value
@@ -384,31 +384,31 @@ Class Ln
         Dim nl As String
         Dim c As Integer
         Dim placeHolder As String
-        Dim VarRenderringProvider As String
-        VarRenderringProvider = String.Empty
+        Dim strRenderingProvider As String
+        strRenderingProvider = String.Empty
         ' Falls back in a fixed order: line NPI, line performing provider, claim NPI, claim legacy
         ' provider, then r.NPI and r.ProviderNumber. The first non-empty value wins. A Nothing
         ' string compares equal to "", so Nothing is skipped like empty. If all six are empty, the
         ' label prints with no value.
         If mvarNPI > "" Then
-            VarRenderringProvider = mvarNPI
+            strRenderingProvider = mvarNPI
         ElseIf mvarPerformingProvider > "" Then
-            VarRenderringProvider = mvarPerformingProvider
+            strRenderingProvider = mvarPerformingProvider
         ElseIf ClaimNPI > "" Then
-            VarRenderringProvider = ClaimNPI
+            strRenderingProvider = ClaimNPI
         ElseIf ClaimLegacyProv > "" Then
-            VarRenderringProvider = ClaimLegacyProv
+            strRenderingProvider = ClaimLegacyProv
         ElseIf r.NPI > "" Then
-            VarRenderringProvider = r.NPI
+            strRenderingProvider = r.NPI
         ElseIf r.ProviderNumber > "" Then
-            VarRenderringProvider = r.ProviderNumber
+            strRenderingProvider = r.ProviderNumber
         End If
         nl = vbNewLine
         ' The leading newline separates this block from any text it is appended to.
         DumpLine = DumpLine & nl & "                           Service Line # " & lineNum & nl
         ' Every label is padded so the colons line up in one column. The group rows below reuse
         ' that width, so keep them in step when adding fields.
-        DumpLine = DumpLine & "Rendering Provider                 : " & VarRenderringProvider & nl
+        DumpLine = DumpLine & "Rendering Provider                 : " & strRenderingProvider & nl
         DumpLine = DumpLine & "From Date                          : " & mvarFromDate & nl
         DumpLine = DumpLine & "To Date                            : " & mvarToDate & nl
         DumpLine = DumpLine & "Place of Service                   : " & mvarPlaceOfService & nl

@@ -1309,7 +1309,7 @@ Class PrintRemit
                             mvarProcedureMod2 = mvarProcedureMod2.PadRight(2)
                             mvarProcedureMod3 = String.Format("{0:##}", .ProcedureMod3)
                             mvarProcedureMod3 = mvarProcedureMod3.PadRight(2)
-                            mvarProcedureMod4 = String.Format("{0:##}", .ProceudreMod4)
+                            mvarProcedureMod4 = String.Format("{0:##}", .ProcedureMod4)
                             mvarProcedureMod4 = mvarProcedureMod4.PadRight(2)
                             mvarProcMod = mvarProcedureCode & mvarProcedureMod1 & mvarProcedureMod2 & mvarProcedureMod3 & mvarProcedureMod4
                             mvarProcMod = String.Format(mvarProcMod.PadRight(14))
@@ -1517,7 +1517,7 @@ Class PrintRemit
                 Next
 
                 ' Claim totals
-                mvarPatientResponsibility = String.Format("{0:#######0.00}", .PatientResponsiblity).PadLeft(11)
+                mvarPatientResponsibility = String.Format("{0:#######0.00}", .PatientResponsibility).PadLeft(11)
                 mvarTotalGroupCDAmount = String.Format("{0:#######0.00}", .TotalGroupCDAmount).PadLeft(11)
                 mvarTotalBilledAmount = String.Format("{0:#######0.00}", .TotalBilledAmount).PadLeft(11)
                 mvarTotalAllowedAmount = String.Format("{0:#######0.00}", .TotalAllowedAmount).PadLeft(11)

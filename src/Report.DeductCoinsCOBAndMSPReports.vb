@@ -151,7 +151,7 @@ Partial Module Report
 
                     ' Modifiers are joined with no separator, so 25 and 59 print as 2559.
                     strVals = pc.PatientLastName & " " & pc.PatientFirstName _
-                             & strField & pc.PatientMID & strField & x.ProcedureMod1 & x.ProcedureMod2 & x.ProcedureMod3 & x.ProceudreMod4 _
+                             & strField & pc.PatientMID & strField & x.ProcedureMod1 & x.ProcedureMod2 & x.ProcedureMod3 & x.ProcedureMod4 _
                              & strField _
                              & strInReasons _
                              & strField _
@@ -198,7 +198,7 @@ Partial Module Report
                             & String.Format("{0:#####0.00}", x.PaidAmount) & strField _
                             & pc.PatientLastName & " " & pc.PatientFirstName & strField _
                             & pc.PatientMID & strField _
-                            & x.ProcedureMod1 & x.ProcedureMod2 & x.ProcedureMod3 & x.ProceudreMod4 _
+                            & x.ProcedureMod1 & x.ProcedureMod2 & x.ProcedureMod3 & x.ProcedureMod4 _
                             & strField _
                             & strInReasons & strOutReasons & strField _
                             & strInCodes & strOutCodes

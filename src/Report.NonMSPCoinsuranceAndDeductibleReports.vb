@@ -305,7 +305,7 @@ Partial Module Report
                     strRow = _
                                c.PatientLastName & " " & c.PatientFirstName & _
                                strDataDelim & c.PatientMID & _
-                               strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProceudreMod4 & _
+                               strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
                                strDataDelim & sTmpNRC & _
                                strDataDelim & strRarkCds
 
@@ -353,7 +353,7 @@ Partial Module Report
                             strDataDelim & String.Format("{0:#####0.00}", l.PaidAmount) & _
                             strDataDelim & c.PatientLastName & " " & c.PatientFirstName & _
                             strDataDelim & c.PatientMID & _
-                            strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProceudreMod4 & _
+                            strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
                             strDataDelim & sTmpNRC & sTmpNRCx & _
                             strDataDelim & strRarkCds & strGRsnCds
 
@@ -546,7 +546,7 @@ Partial Module Report
                     strRow = _
                                c.PatientLastName & " " & c.PatientFirstName & _
                                strDataDelim & c.PatientMID & _
-                               strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProceudreMod4 & _
+                               strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
                                strDataDelim & sTmpNRC & _
                                strDataDelim & strRarkCds
 
@@ -586,7 +586,7 @@ Partial Module Report
                             strDataDelim & String.Format("{0:#####0.00}", l.PaidAmount) & _
                             strDataDelim & c.PatientLastName & " " & c.PatientFirstName & _
                             strDataDelim & c.PatientMID & _
-                            strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProceudreMod4 & _
+                            strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
                             strDataDelim & sTmpNRC & sTmpNRCx & _
                             strDataDelim & strRarkCds & strGRsnCds
 

@@ -129,7 +129,7 @@ Partial Module Report
                         End If
                         If c3 >= 5 Then Exit For
                     Next
-                    prov = c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProceudreMod4 & groupCodeTotal & rsnCodes & groupCodeTotal & remCodes
+                    prov = c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeTotal & remCodes
                     col.Add(prov)
                     ' An overflow row is added only when there are extra codes, so each line gives
                     ' two or three display rows. The "rsrm", "rm" and "rs" tags show which kinds
@@ -150,7 +150,7 @@ Partial Module Report
                     ' and up to five remarks.
                     prov = String.Format("{0:00000}", ctr) & groupCodeTotal & thisProvID & groupCodeTotal & c.PatientControlNumber & groupCodeTotal & c.ClaimControlNumber & groupCodeTotal & String.Format("{0:00}", lnNum) & groupCodeTotal & _
                     sdate & "-" & edate & groupCodeTotal & procOrNDC & groupCodeTotal & String.Format("{0:#####0.00}", n.BilledAmount) & groupCodeTotal & String.Format("{0:#####0.00}", n.AllowedAmount) & groupCodeTotal & String.Format("{0:#####0.00}", Deduct) & groupCodeTotal & String.Format("{0:#####0.00}", ttlCoin) & groupCodeTotal & String.Format("{0:#####0.00}", n.PaidAmount) & groupCodeTotal & _
-                    c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProceudreMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
+                    c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
                     colExp.Add(prov)
 
                     gttlLines = gttlLines + 1
@@ -295,7 +295,7 @@ Partial Module Report
                         End If
                         If c3 >= 5 Then Exit For
                     Next
-                    prov = c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProceudreMod4 & groupCodeTotal & rsnCodes & groupCodeTotal & remCodes
+                    prov = c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeTotal & remCodes
                     col.Add(prov)
                     If groupCodeRsns <> "" And remTotal <> "" Then
                         prov = "rsrm" & groupCodeTotal & groupCodeRsns & groupCodeTotal & remTotal
@@ -309,7 +309,7 @@ Partial Module Report
                     End If
                     prov = String.Format("{0:00000}", ctr) & groupCodeTotal & thisProvID & groupCodeTotal & c.PatientControlNumber & groupCodeTotal & c.ClaimControlNumber & groupCodeTotal & String.Format("{0:00}", lnNum) & groupCodeTotal & _
                     sdate & "-" & edate & groupCodeTotal & procOrNDC & groupCodeTotal & String.Format("{0:#####0.00}", n.BilledAmount) & groupCodeTotal & String.Format("{0:#####0.00}", n.AllowedAmount) & groupCodeTotal & String.Format("{0:#####0.00}", ttlDed) & groupCodeTotal & String.Format("{0:#####0.00}", ttlCoin) & groupCodeTotal & String.Format("{0:#####0.00}", n.PaidAmount) & groupCodeTotal & _
-                    c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProceudreMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
+                    c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
                     colExp.Add(prov)
 
                     gttlLines = gttlLines + 1

@@ -601,7 +601,7 @@ Module map
                 clm.PatientControlNumber = p.Fields("CLP0001")
                 clm.ClaimStatusCD = p.Fields("CLP0002")
                 clm.TotalProviderPaidAmount = MapCurrency(p.Fields("CLP0004"))
-                clm.PatientResponsiblity = MapCurrency(p.Fields("CLP0005"))
+                clm.PatientResponsibility = MapCurrency(p.Fields("CLP0005"))
                 clm.ClaimControlNumber = p.Fields("CLP0007")
         End Select
 
@@ -941,7 +941,7 @@ Module map
                     Lin.ProcedureMod1 = p.CompFields("SVC0103")
                     Lin.ProcedureMod2 = p.CompFields("SVC0104")
                     Lin.ProcedureMod3 = p.CompFields("SVC0105")
-                    Lin.ProceudreMod4 = p.CompFields("SVC0106")
+                    Lin.ProcedureMod4 = p.CompFields("SVC0106")
 
                 End If
                 Lin.NDC = ""
@@ -953,7 +953,7 @@ Module map
                     Lin.ProcedureMod2 = ""
 
                     Lin.ProcedureMod3 = ""
-                    Lin.ProceudreMod4 = ""
+                    Lin.ProcedureMod4 = ""
                 End If
 
 
