@@ -156,16 +156,16 @@ Partial Module Report
         Dim fd As String
         Dim td As String
         Dim l As Ln
-        Dim sngTotAmt As Decimal
-        Dim dblsng As Decimal
+        Dim decTotAmt As Decimal
+        Dim decAmount As Decimal
         Dim ProvID As String
-        Dim strGRsnCds As String
-        Dim strRarkCds As String
-        Dim strRdCd As String
+        Dim strRemarkOverflow As String
+        Dim strRemarkCds As String
+        Dim strCode As String
         Dim intCt As Integer
         Dim intCodeCt As Integer
-        Dim sTmpNRC As String
-        Dim sTmpNRCx As String
+        Dim strReasonCds As String
+        Dim strReasonOverflow As String
         Dim ProcCodeOrNDC As String
 
         gttlLines = 0.0
@@ -190,8 +190,8 @@ Partial Module Report
 
             ' Line numbering restarts for each claim.
             intCt = 0
-            strRarkCds = ""
-            sTmpNRC = ""
+            strRemarkCds = ""
+            strReasonCds = ""
 
 
             ' Incremented for every claim, matching or not, so ClaimIndex is the claim's 1-based
@@ -203,15 +203,15 @@ Partial Module Report
 
                 ' Sums every co-insurance entry on the line. A line with no entries totals zero
                 ' and is left out, as is one whose entries net to zero or less.
-                For Each dblsng In l.CoInsuranceAmount
+                For Each decAmount In l.CoInsuranceAmount
 
-                    sngTotAmt = sngTotAmt + dblsng
+                    decTotAmt = decTotAmt + decAmount
 
                 Next
 
                 intCt = intCt + 1
 
-                If sngTotAmt > 0 Then
+                If decTotAmt > 0 Then
                     srchRes = Nothing
                     srchRes = New SearchResult
 
@@ -257,25 +257,25 @@ Partial Module Report
                                 strDataDelim & ProcCodeOrNDC & _
                                 strDataDelim & String.Format("{0:#####0.00}", l.BilledAmount) & _
                                 strDataDelim & String.Format("{0:#####0.00}", l.AllowedAmount) & _
-                                strDataDelim & String.Format("{0:#####0.00}", sngTotAmt) & _
+                                strDataDelim & String.Format("{0:#####0.00}", decTotAmt) & _
                                 strDataDelim & String.Format("{0:#####0.00}", l.PaidAmount)
 
 
                     colReportRows.Add(strRow)
 
-                    strRarkCds = ""
-                    strGRsnCds = ""
+                    strRemarkCds = ""
+                    strRemarkOverflow = ""
 
                     intCodeCt = 0
                     ' Remark codes 1 to 3 go on the name row and codes 4 and 5 on the overflow
                     ' row; any past the fifth are dropped. With codes A B C D E F the parts are "A
                     ' B C " and "D E ", and F is not shown.
-                    For Each strRdCd In l.RemarkCode
+                    For Each strCode In l.RemarkCode
                         intCodeCt = intCodeCt + 1
                         If intCodeCt < 4 Then
-                            strRarkCds = strRarkCds & strRdCd & " "
+                            strRemarkCds = strRemarkCds & strCode & " "
                         Else
-                            strGRsnCds = strGRsnCds & strRdCd & " "
+                            strRemarkOverflow = strRemarkOverflow & strCode & " "
                         End If
                         If intCodeCt >= 5 Then
                             Exit For
@@ -283,16 +283,16 @@ Partial Module Report
                     Next
 
                     intCodeCt = 0
-                    sTmpNRC = ""
-                    sTmpNRCx = ""
+                    strReasonCds = ""
+                    strReasonOverflow = ""
                     ' Group and reason codes split after two instead: codes 1 and 2 stay on the
                     ' name row, 3 to 5 go on the overflow row, and the rest are dropped.
-                    For Each strRdCd In l.GroupNReason
+                    For Each strCode In l.GroupNReason
                         intCodeCt = intCodeCt + 1
                         If intCodeCt < 3 Then
-                            sTmpNRC = sTmpNRC & strRdCd & " "
+                            strReasonCds = strReasonCds & strCode & " "
                         Else
-                            sTmpNRCx = sTmpNRCx & strRdCd & " "
+                            strReasonOverflow = strReasonOverflow & strCode & " "
                         End If
                         If intCodeCt >= 5 Then
                             Exit For
@@ -306,8 +306,8 @@ Partial Module Report
                                c.PatientLastName & " " & c.PatientFirstName & _
                                strDataDelim & c.PatientMID & _
                                strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
-                               strDataDelim & sTmpNRC & _
-                               strDataDelim & strRarkCds
+                               strDataDelim & strReasonCds & _
+                               strDataDelim & strRemarkCds
 
                     colReportRows.Add(strRow)
 
@@ -317,21 +317,21 @@ Partial Module Report
                     ' tells which parts follow, so a reader of the printed rows must check that
                     ' marker rather than count fields. A printed line thus takes two or three rows
                     ' while the export takes one, so the two collections differ in length.
-                    If sTmpNRCx <> "" And strGRsnCds <> "" Then
+                    If strReasonOverflow <> "" And strRemarkOverflow <> "" Then
                         strRow = _
                                  "rsrm" & _
-                                strDataDelim & sTmpNRCx & _
-                                 strDataDelim & strGRsnCds
+                                strDataDelim & strReasonOverflow & _
+                                 strDataDelim & strRemarkOverflow
                         colReportRows.Add(strRow)
-                    ElseIf strGRsnCds <> "" Then
+                    ElseIf strRemarkOverflow <> "" Then
                         strRow = _
                                  "rm" & _
-                                 strDataDelim & strGRsnCds
+                                 strDataDelim & strRemarkOverflow
                         colReportRows.Add(strRow)
-                    ElseIf sTmpNRCx <> "" Then
+                    ElseIf strReasonOverflow <> "" Then
                         strRow = _
                                  "rs" & _
-                                 strDataDelim & sTmpNRCx
+                                 strDataDelim & strReasonOverflow
                         colReportRows.Add(strRow)
                     End If
 
@@ -349,29 +349,29 @@ Partial Module Report
                             strDataDelim & ProcCodeOrNDC & _
                             strDataDelim & String.Format("{0:#####0.00}", l.BilledAmount) & _
                             strDataDelim & String.Format("{0:#####0.00}", l.AllowedAmount) & _
-                            strDataDelim & String.Format("{0:#####0.00}", sngTotAmt) & _
+                            strDataDelim & String.Format("{0:#####0.00}", decTotAmt) & _
                             strDataDelim & String.Format("{0:#####0.00}", l.PaidAmount) & _
                             strDataDelim & c.PatientLastName & " " & c.PatientFirstName & _
                             strDataDelim & c.PatientMID & _
                             strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
-                            strDataDelim & sTmpNRC & sTmpNRCx & _
-                            strDataDelim & strRarkCds & strGRsnCds
+                            strDataDelim & strReasonCds & strReasonOverflow & _
+                            strDataDelim & strRemarkCds & strRemarkOverflow
 
                     colExportRows.Add(strRow)
 
                     gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + l.BilledAmount
                     gttlAllowed = gttlAllowed + l.AllowedAmount
-                    gttlCoins = gttlCoins + sngTotAmt
+                    gttlCoins = gttlCoins + decTotAmt
                     gttlPdProv = gttlPdProv + l.PaidAmount
 
                 End If
 
-                ' sngTotAmt must be cleared here, for every line and not only for reported ones.
+                ' decTotAmt must be cleared here, for every line and not only for reported ones.
                 ' Otherwise a skipped line's zero or negative sum would carry into the next line's
                 ' total.
-                dblsng = 0
-                sngTotAmt = 0
+                decAmount = 0
+                decTotAmt = 0
 
             Next
 
@@ -390,7 +390,7 @@ Partial Module Report
 
 #End Region
 
-#Region "Dedcutbile Lines"
+#Region "Deductible Lines"
 
     ''' <summary>
     ''' Same layout and rules as the co-insurance report, but selects on the line's deductible
@@ -409,15 +409,15 @@ Partial Module Report
         Dim fd As String
         Dim td As String
         Dim l As Ln
-        Dim sngTotAmt As Decimal
-        Dim dblsng As Decimal
-        Dim strGRsnCds As String
-        Dim strRarkCds As String
-        Dim strRdCd As String
+        Dim decTotAmt As Decimal
+        Dim decAmount As Decimal
+        Dim strRemarkOverflow As String
+        Dim strRemarkCds As String
+        Dim strCode As String
         Dim intCt As Integer
         Dim intCodeCt As Integer
-        Dim sTmpNRC As String
-        Dim sTmpNRCx As String
+        Dim strReasonCds As String
+        Dim strReasonOverflow As String
         Dim ProcCodeOrNDC As String
         Dim Prov As String
 
@@ -444,8 +444,8 @@ Partial Module Report
         For Each c In r.Claim
 
             intCt = 0
-            strRarkCds = ""
-            sTmpNRC = ""
+            strRemarkCds = ""
+            strReasonCds = ""
 
 
             ' Incremented for every claim, so ClaimIndex is the claim's position in r.Claim.
@@ -454,16 +454,16 @@ Partial Module Report
             'all claims
             For Each l In c.ClaimLine
 
-                For Each dblsng In l.DeductibleAmount
+                For Each decAmount In l.DeductibleAmount
 
-                    sngTotAmt = sngTotAmt + dblsng
+                    decTotAmt = decTotAmt + decAmount
 
                 Next
 
                 intCt = intCt + 1
 
                 ' Only a positive deductible sum puts the line on the report.
-                If sngTotAmt > 0 Then
+                If decTotAmt > 0 Then
                     srchRes = Nothing
                     srchRes = New SearchResult
 
@@ -505,22 +505,22 @@ Partial Module Report
                                 strDataDelim & ProcCodeOrNDC & _
                                 strDataDelim & String.Format("{0:#####0.00}", l.BilledAmount) & _
                                 strDataDelim & String.Format("{0:#####0.00}", l.AllowedAmount) & _
-                                strDataDelim & String.Format("{0:#####0.00}", sngTotAmt) & _
+                                strDataDelim & String.Format("{0:#####0.00}", decTotAmt) & _
                                 strDataDelim & String.Format("{0:#####0.00}", l.PaidAmount)
 
 
                     colReportRows.Add(strRow)
 
-                    strRarkCds = ""
-                    strGRsnCds = ""
+                    strRemarkCds = ""
+                    strRemarkOverflow = ""
 
                     intCodeCt = 0
-                    For Each strRdCd In l.RemarkCode
+                    For Each strCode In l.RemarkCode
                         intCodeCt = intCodeCt + 1
                         If intCodeCt < 4 Then
-                            strRarkCds = strRarkCds & strRdCd & " "
+                            strRemarkCds = strRemarkCds & strCode & " "
                         Else
-                            strGRsnCds = strGRsnCds & strRdCd & " "
+                            strRemarkOverflow = strRemarkOverflow & strCode & " "
                         End If
                         If intCodeCt >= 5 Then
                             Exit For
@@ -528,14 +528,14 @@ Partial Module Report
                     Next
 
                     intCodeCt = 0
-                    sTmpNRC = ""
-                    sTmpNRCx = ""
-                    For Each strRdCd In l.GroupNReason
+                    strReasonCds = ""
+                    strReasonOverflow = ""
+                    For Each strCode In l.GroupNReason
                         intCodeCt = intCodeCt + 1
                         If intCodeCt < 3 Then
-                            sTmpNRC = sTmpNRC & strRdCd & " "
+                            strReasonCds = strReasonCds & strCode & " "
                         Else
-                            sTmpNRCx = sTmpNRCx & strRdCd & " "
+                            strReasonOverflow = strReasonOverflow & strCode & " "
                         End If
                         If intCodeCt >= 5 Then
                             Exit For
@@ -547,27 +547,27 @@ Partial Module Report
                                c.PatientLastName & " " & c.PatientFirstName & _
                                strDataDelim & c.PatientMID & _
                                strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
-                               strDataDelim & sTmpNRC & _
-                               strDataDelim & strRarkCds
+                               strDataDelim & strReasonCds & _
+                               strDataDelim & strRemarkCds
 
                     colReportRows.Add(strRow)
 
 
-                    If sTmpNRCx <> "" And strGRsnCds <> "" Then
+                    If strReasonOverflow <> "" And strRemarkOverflow <> "" Then
                         strRow = _
                                  "rsrm" & _
-                                strDataDelim & sTmpNRCx & _
-                                 strDataDelim & strGRsnCds
+                                strDataDelim & strReasonOverflow & _
+                                 strDataDelim & strRemarkOverflow
                         colReportRows.Add(strRow)
-                    ElseIf strGRsnCds <> "" Then
+                    ElseIf strRemarkOverflow <> "" Then
                         strRow = _
                                  "rm" & _
-                                 strDataDelim & strGRsnCds
+                                 strDataDelim & strRemarkOverflow
                         colReportRows.Add(strRow)
-                    ElseIf sTmpNRCx <> "" Then
+                    ElseIf strReasonOverflow <> "" Then
                         strRow = _
                                  "rs" & _
-                                 strDataDelim & sTmpNRCx
+                                 strDataDelim & strReasonOverflow
                         colReportRows.Add(strRow)
                     End If
 
@@ -582,26 +582,26 @@ Partial Module Report
                             strDataDelim & ProcCodeOrNDC & _
                             strDataDelim & String.Format("{0:#####0.00}", l.BilledAmount) & _
                             strDataDelim & String.Format("{0:#####0.00}", l.AllowedAmount) & _
-                            strDataDelim & String.Format("{0:#####0.00}", sngTotAmt) & _
+                            strDataDelim & String.Format("{0:#####0.00}", decTotAmt) & _
                             strDataDelim & String.Format("{0:#####0.00}", l.PaidAmount) & _
                             strDataDelim & c.PatientLastName & " " & c.PatientFirstName & _
                             strDataDelim & c.PatientMID & _
                             strDataDelim & l.ProcedureMod1 & l.ProcedureMod2 & l.ProcedureMod3 & l.ProcedureMod4 & _
-                            strDataDelim & sTmpNRC & sTmpNRCx & _
-                            strDataDelim & strRarkCds & strGRsnCds
+                            strDataDelim & strReasonCds & strReasonOverflow & _
+                            strDataDelim & strRemarkCds & strRemarkOverflow
 
                     colExportRows.Add(strRow)
 
                     gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + l.BilledAmount
                     gttlAllowed = gttlAllowed + l.AllowedAmount
-                    gttlDeduct = gttlDeduct + sngTotAmt
+                    gttlDeduct = gttlDeduct + decTotAmt
                     gttlPdProv = gttlPdProv + l.PaidAmount
 
                 End If
 
-                dblsng = 0
-                sngTotAmt = 0
+                decAmount = 0
+                decTotAmt = 0
 
             Next
 

@@ -14,11 +14,11 @@ Partial Module Report
         Dim lnNum As Integer
         Dim thisProvID As String
         Dim ctr As Long
-        Dim rsnCodes, remCodes, groupCodeRsns As String
-        Dim remTotal, sdate, edate, procOrNDC As String
-        Dim prov As String
+        Dim rsnCodes, remCodes, rsnOverflow As String
+        Dim remOverflow, sdate, edate, procOrNDC As String
+        Dim strRow As String
         Dim c3 As Integer
-        Dim groupCodeTotal As String = "*"
+        Dim strDataDelim As String = "*"
         Dim clmIdx As Integer
         Dim ttlDed As Decimal
         Dim ttlCoin As Decimal
@@ -95,12 +95,12 @@ Partial Module Report
                     ' First display row, with '*'-separated fields. The counter is padded to five
                     ' digits and amounts print with two decimals, e.g. ctr 7 gives "00007" and
                     ' 1234.5 gives "1234.50".
-                    prov = String.Format("{0:00000}", ctr) & groupCodeTotal & thisProvID & groupCodeTotal & c.PatientControlNumber & groupCodeTotal & c.ClaimControlNumber & groupCodeTotal & String.Format("{0:00}", lnNum) & groupCodeTotal & _
-                    sdate & "-" & edate & groupCodeTotal & procOrNDC & groupCodeTotal & String.Format("{0:#####0.00}", n.BilledAmount) & groupCodeTotal & String.Format("{0:#####0.00}", n.AllowedAmount) & groupCodeTotal & String.Format("{0:#####0.00}", Deduct) & groupCodeTotal & String.Format("{0:#####0.00}", ttlCoin) & groupCodeTotal & String.Format("{0:#####0.00}", n.PaidAmount)
-                    col.Add(prov)
+                    strRow = String.Format("{0:00000}", ctr) & strDataDelim & thisProvID & strDataDelim & c.PatientControlNumber & strDataDelim & c.ClaimControlNumber & strDataDelim & String.Format("{0:00}", lnNum) & strDataDelim & _
+                    sdate & "-" & edate & strDataDelim & procOrNDC & strDataDelim & String.Format("{0:#####0.00}", n.BilledAmount) & strDataDelim & String.Format("{0:#####0.00}", n.AllowedAmount) & strDataDelim & String.Format("{0:#####0.00}", Deduct) & strDataDelim & String.Format("{0:#####0.00}", ttlCoin) & strDataDelim & String.Format("{0:#####0.00}", n.PaidAmount)
+                    col.Add(strRow)
                     ' get all remark codes into string
                     remCodes = ""
-                    remTotal = ""
+                    remOverflow = ""
                     c3 = 0
                     ' The first three remark codes go on the main row and the fourth and fifth go
                     ' to overflow. Past five the loop stops, so with six codes the sixth is
@@ -110,14 +110,14 @@ Partial Module Report
                         If c3 < 4 Then
                             remCodes = remCodes & s & " "
                         Else
-                            remTotal = remTotal & s & " "
+                            remOverflow = remOverflow & s & " "
                         End If
                         If c3 >= 5 Then Exit For
                     Next
                     '      rem (claim)
                     c3 = 0
                     rsnCodes = ""
-                    groupCodeRsns = ""
+                    rsnOverflow = ""
                     ' The first two reason entries go on the main row and the third through fifth
                     ' go to overflow. Anything past five is dropped.
                     For Each s In n.GroupNReason  ' these are everything past the first two digits (A5-23, A5-23,A6-23,A7-23, etc...)
@@ -125,33 +125,32 @@ Partial Module Report
                         If c3 < 3 Then
                             rsnCodes = rsnCodes & s & " "
                         Else
-                            groupCodeRsns = groupCodeRsns & s & " "
+                            rsnOverflow = rsnOverflow & s & " "
                         End If
                         If c3 >= 5 Then Exit For
                     Next
-                    prov = c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeTotal & remCodes
-                    col.Add(prov)
+                    strRow = c.PatientLastName & " " & c.PatientFirstName & strDataDelim & c.PatientMID & strDataDelim & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & strDataDelim & rsnCodes & strDataDelim & remCodes
+                    col.Add(strRow)
                     ' An overflow row is added only when there are extra codes, so each line gives
                     ' two or three display rows. The "rsrm", "rm" and "rs" tags show which kinds
                     ' follow.
-                    If groupCodeRsns <> "" And remTotal <> "" Then
-                        prov = "rsrm" & groupCodeTotal & groupCodeRsns & groupCodeTotal & remTotal
-                        col.Add(prov)
-                    ElseIf remTotal <> "" Then
-                        prov = "rm" & groupCodeTotal & remTotal
-                        col.Add(prov)
-                    ElseIf groupCodeRsns <> "" Then
-                        prov = "rs" & groupCodeTotal & groupCodeRsns
-                        col.Add(prov)
+                    If rsnOverflow <> "" And remOverflow <> "" Then
+                        strRow = "rsrm" & strDataDelim & rsnOverflow & strDataDelim & remOverflow
+                        col.Add(strRow)
+                    ElseIf remOverflow <> "" Then
+                        strRow = "rm" & strDataDelim & remOverflow
+                        col.Add(strRow)
+                    ElseIf rsnOverflow <> "" Then
+                        strRow = "rs" & strDataDelim & rsnOverflow
+                        col.Add(strRow)
                     End If
                     'rsn (claim)
-                    Dim qt As String = """"
                     ' An export row is one row per line with all codes joined: up to five reasons
                     ' and up to five remarks.
-                    prov = String.Format("{0:00000}", ctr) & groupCodeTotal & thisProvID & groupCodeTotal & c.PatientControlNumber & groupCodeTotal & c.ClaimControlNumber & groupCodeTotal & String.Format("{0:00}", lnNum) & groupCodeTotal & _
-                    sdate & "-" & edate & groupCodeTotal & procOrNDC & groupCodeTotal & String.Format("{0:#####0.00}", n.BilledAmount) & groupCodeTotal & String.Format("{0:#####0.00}", n.AllowedAmount) & groupCodeTotal & String.Format("{0:#####0.00}", Deduct) & groupCodeTotal & String.Format("{0:#####0.00}", ttlCoin) & groupCodeTotal & String.Format("{0:#####0.00}", n.PaidAmount) & groupCodeTotal & _
-                    c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
-                    colExp.Add(prov)
+                    strRow = String.Format("{0:00000}", ctr) & strDataDelim & thisProvID & strDataDelim & c.PatientControlNumber & strDataDelim & c.ClaimControlNumber & strDataDelim & String.Format("{0:00}", lnNum) & strDataDelim & _
+                    sdate & "-" & edate & strDataDelim & procOrNDC & strDataDelim & String.Format("{0:#####0.00}", n.BilledAmount) & strDataDelim & String.Format("{0:#####0.00}", n.AllowedAmount) & strDataDelim & String.Format("{0:#####0.00}", Deduct) & strDataDelim & String.Format("{0:#####0.00}", ttlCoin) & strDataDelim & String.Format("{0:#####0.00}", n.PaidAmount) & strDataDelim & _
+                    c.PatientLastName & " " & c.PatientFirstName & strDataDelim & c.PatientMID & strDataDelim & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & strDataDelim & rsnCodes & rsnOverflow & strDataDelim & remCodes & remOverflow
+                    colExp.Add(strRow)
 
                     gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + n.BilledAmount
@@ -191,11 +190,11 @@ Partial Module Report
         Dim lnNum As Integer
         Dim thisProvID As String
         Dim ctr As Long
-        Dim rsnCodes, remCodes, groupCodeRsns As String
-        Dim remTotal, sdate, edate, procOrNDC As String
-        Dim prov As String
+        Dim rsnCodes, remCodes, rsnOverflow As String
+        Dim remOverflow, sdate, edate, procOrNDC As String
+        Dim strRow As String
         Dim c3 As Integer
-        Dim groupCodeTotal As String = "*"
+        Dim strDataDelim As String = "*"
         Dim clmIdx As Integer
         Dim ttlDed As Decimal
         Dim ttlCoin As Decimal
@@ -261,13 +260,13 @@ Partial Module Report
                     Else
                         procOrNDC = n.ProcedureCode
                     End If
-                    prov = String.Format("{0:00000}", ctr) & groupCodeTotal & thisProvID & groupCodeTotal & c.PatientControlNumber & groupCodeTotal & c.ClaimControlNumber & groupCodeTotal & String.Format("{0:00}", lnNum) & groupCodeTotal & _
-                    sdate & "-" & edate & groupCodeTotal & procOrNDC & groupCodeTotal & String.Format("{0:#####0.00}", n.BilledAmount) & groupCodeTotal & String.Format("{0:#####0.00}", n.AllowedAmount) & groupCodeTotal & String.Format("{0:#####0.00}", ttlDed) & groupCodeTotal & String.Format("{0:#####0.00}", ttlCoin) & groupCodeTotal & String.Format("{0:#####0.00}", n.PaidAmount)
-                    col.Add(prov)
+                    strRow = String.Format("{0:00000}", ctr) & strDataDelim & thisProvID & strDataDelim & c.PatientControlNumber & strDataDelim & c.ClaimControlNumber & strDataDelim & String.Format("{0:00}", lnNum) & strDataDelim & _
+                    sdate & "-" & edate & strDataDelim & procOrNDC & strDataDelim & String.Format("{0:#####0.00}", n.BilledAmount) & strDataDelim & String.Format("{0:#####0.00}", n.AllowedAmount) & strDataDelim & String.Format("{0:#####0.00}", ttlDed) & strDataDelim & String.Format("{0:#####0.00}", ttlCoin) & strDataDelim & String.Format("{0:#####0.00}", n.PaidAmount)
+                    col.Add(strRow)
 
                     ' get all remark codes into string
                     remCodes = ""
-                    remTotal = ""
+                    remOverflow = ""
                     c3 = 0
                     ' Same limits as the denied report: three remark codes on the main row, two in
                     ' overflow, and the rest dropped.
@@ -276,14 +275,14 @@ Partial Module Report
                         If c3 < 4 Then
                             remCodes = remCodes & s & " "
                         Else
-                            remTotal = remTotal & s & " "
+                            remOverflow = remOverflow & s & " "
                         End If
                         If c3 >= 5 Then Exit For
                     Next
                     '      rem (claim)
                     c3 = 0
                     rsnCodes = ""
-                    groupCodeRsns = ""
+                    rsnOverflow = ""
                     ' Two reason entries on the main row, up to three in overflow, and the rest
                     ' dropped.
                     For Each s In n.GroupNReason  ' these are everything past the first two digits (A5-23, A5-23,A6-23,A7-23, etc...)
@@ -291,26 +290,26 @@ Partial Module Report
                         If c3 < 3 Then
                             rsnCodes = rsnCodes & s & " "
                         Else
-                            groupCodeRsns = groupCodeRsns & s & " "
+                            rsnOverflow = rsnOverflow & s & " "
                         End If
                         If c3 >= 5 Then Exit For
                     Next
-                    prov = c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeTotal & remCodes
-                    col.Add(prov)
-                    If groupCodeRsns <> "" And remTotal <> "" Then
-                        prov = "rsrm" & groupCodeTotal & groupCodeRsns & groupCodeTotal & remTotal
-                        col.Add(prov)
-                    ElseIf remTotal <> "" Then
-                        prov = "rm" & groupCodeTotal & remTotal
-                        col.Add(prov)
-                    ElseIf groupCodeRsns <> "" Then
-                        prov = "rs" & groupCodeTotal & groupCodeRsns
-                        col.Add(prov)
+                    strRow = c.PatientLastName & " " & c.PatientFirstName & strDataDelim & c.PatientMID & strDataDelim & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & strDataDelim & rsnCodes & strDataDelim & remCodes
+                    col.Add(strRow)
+                    If rsnOverflow <> "" And remOverflow <> "" Then
+                        strRow = "rsrm" & strDataDelim & rsnOverflow & strDataDelim & remOverflow
+                        col.Add(strRow)
+                    ElseIf remOverflow <> "" Then
+                        strRow = "rm" & strDataDelim & remOverflow
+                        col.Add(strRow)
+                    ElseIf rsnOverflow <> "" Then
+                        strRow = "rs" & strDataDelim & rsnOverflow
+                        col.Add(strRow)
                     End If
-                    prov = String.Format("{0:00000}", ctr) & groupCodeTotal & thisProvID & groupCodeTotal & c.PatientControlNumber & groupCodeTotal & c.ClaimControlNumber & groupCodeTotal & String.Format("{0:00}", lnNum) & groupCodeTotal & _
-                    sdate & "-" & edate & groupCodeTotal & procOrNDC & groupCodeTotal & String.Format("{0:#####0.00}", n.BilledAmount) & groupCodeTotal & String.Format("{0:#####0.00}", n.AllowedAmount) & groupCodeTotal & String.Format("{0:#####0.00}", ttlDed) & groupCodeTotal & String.Format("{0:#####0.00}", ttlCoin) & groupCodeTotal & String.Format("{0:#####0.00}", n.PaidAmount) & groupCodeTotal & _
-                    c.PatientLastName & " " & c.PatientFirstName & groupCodeTotal & c.PatientMID & groupCodeTotal & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & groupCodeTotal & rsnCodes & groupCodeRsns & groupCodeTotal & remCodes & remTotal
-                    colExp.Add(prov)
+                    strRow = String.Format("{0:00000}", ctr) & strDataDelim & thisProvID & strDataDelim & c.PatientControlNumber & strDataDelim & c.ClaimControlNumber & strDataDelim & String.Format("{0:00}", lnNum) & strDataDelim & _
+                    sdate & "-" & edate & strDataDelim & procOrNDC & strDataDelim & String.Format("{0:#####0.00}", n.BilledAmount) & strDataDelim & String.Format("{0:#####0.00}", n.AllowedAmount) & strDataDelim & String.Format("{0:#####0.00}", ttlDed) & strDataDelim & String.Format("{0:#####0.00}", ttlCoin) & strDataDelim & String.Format("{0:#####0.00}", n.PaidAmount) & strDataDelim & _
+                    c.PatientLastName & " " & c.PatientFirstName & strDataDelim & c.PatientMID & strDataDelim & n.ProcedureMod1 & n.ProcedureMod2 & n.ProcedureMod3 & n.ProcedureMod4 & strDataDelim & rsnCodes & rsnOverflow & strDataDelim & remCodes & remOverflow
+                    colExp.Add(strRow)
 
                     gttlLines = gttlLines + 1
                     gttlBilled = gttlBilled + n.BilledAmount

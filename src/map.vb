@@ -36,8 +36,6 @@ Module map
 
         Dim linenum As Integer
         Dim stRead As System.IO.StreamReader
-        Dim InThisDash As String
-        Dim section As String
         Dim lngLineLengths As Long
         Dim l As Long
         Dim strTemp As String
@@ -70,7 +68,6 @@ Module map
                 ' LoopID is the first six characters of each line, trimmed. The N3, N4, REF, NM1,
                 ' DTM, CAS and AMT mappers route by it.
                 LoopID = Trim(Left(strTemp, 6))
-                InThisDash = Replace(Mid(strTemp, 7, 3), "*", "", 1)
 
                 p = New FieldParse
                 p.ParseSegment(strTemp, True, True)
@@ -1030,10 +1027,7 @@ Module map
     End Function
 
     Private Sub PopulateClaimTotals()
-        ' This local r hides the module-level remit object. Inside this sub, r is the current
-        ' reason code.
-        Dim r As String
-        Dim t As String
+        Dim strReason As String
         Dim y As Integer = 0
         ' Only line-level adjustments are summed here. Claim-level CAS entries stored on clm do
         ' not enter these totals.
@@ -1046,15 +1040,14 @@ Module map
             ' GroupReason, GroupCode and GroupReasonAmount are parallel lists filled together by
             ' MapCAS. y is the 1-based Collection index they share, so all three must keep the
             ' same length and order.
-            For Each t In lineItem.GroupReason
-                r = CType(t, String)
+            For Each strReason In lineItem.GroupReason
                 y = y + 1
-                Dim tmp As String
-                tmp = lineItem.GroupCode(y)
+                Dim strGroupCode As String
+                strGroupCode = lineItem.GroupCode(y)
                 ' Only PR and CR split by reason: 1 goes to deductible and 2 to coinsurance. Every
                 ' other group or reason goes to TotalGroupCDAmount.
-                If tmp = "PR" Or tmp = "CR" Then
-                    Select Case r
+                If strGroupCode = "PR" Or strGroupCode = "CR" Then
+                    Select Case strReason
                         Case "1"
                             clm.TotalDeductAmount = clm.TotalDeductAmount + lineItem.GroupReasonAmount(y)
                             lineItem.DeductibleAmount.Add(lineItem.GroupReasonAmount(y))
@@ -1098,25 +1091,25 @@ Module map
         ' absent, and On Error Resume Next lets the sub carry on.
         gcolCodes.Remove("1")
         gcolCodes.Remove("2")
-        Dim sngnum As Integer = gcolCodes.Count
-        ' strarray is declared with upper bound sngnum, so it has sngnum + 1 slots and slot 0 is
+        Dim intCodeCount As Integer = gcolCodes.Count
+        ' astrCodes is declared with upper bound intCodeCount, so it has intCodeCount + 1 slots and slot 0 is
         ' never filled. Array.Sort puts that Nothing first, which leaves the codes in slots 1 to
-        ' sngnum. For example, three codes give four slots: after the sort, slot 0 is Nothing and
+        ' intCodeCount. For example, three codes give four slots: after the sort, slot 0 is Nothing and
         ' slots 1 to 3 hold the codes in order.
-        Dim strarray(sngnum) As String
+        Dim astrCodes(intCodeCount) As String
         For Each s As String In gcolCodes
             t = t + 1
-            strarray(t) = s
+            astrCodes(t) = s
         Next
-        Array.Sort(Of String)(strarray)
+        Array.Sort(Of String)(astrCodes)
 
         ' A Collection cannot be sorted in place, so it is rebuilt from the sorted array with each
         ' code as its own key.
         gcolCodes = Nothing
         gcolCodes = New Collection
 
-        For t = 1 To sngnum
-            gcolCodes.Add(strarray(t), strarray(t))
+        For t = 1 To intCodeCount
+            gcolCodes.Add(astrCodes(t), astrCodes(t))
         Next
 
     End Sub
