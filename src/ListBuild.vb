@@ -211,9 +211,8 @@ Public Class ListBuild
     Dim sLoop As String
     Dim sLn As String
     Dim dLn As String
-    ' Index 9 is the Filename column built in BuildRemitListView.
-    Dim sampNbr As String = rv.SelectedItems.Item(0).SubItems.Item(9).Text
-    Using vr As StreamReader = File.OpenText(gstrDataPath & sampNbr)
+    Dim strFileName As String = rv.SelectedItems.Item(0).SubItems.Item(RL_FILE_NAME).Text
+    Using vr As StreamReader = File.OpenText(gstrDataPath & strFileName)
     ' Reads past the header line so that only segment lines are listed below.
     Call h.ReadHeaderRecord(vr)
 

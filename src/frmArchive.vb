@@ -59,7 +59,7 @@ Public Class frmArchive
                     ' CheckedIndices maps the n-th checked row to its item index, and column 9 of
                     ' that row holds the file name.
                     i = lvwArchive.CheckedIndices(intLoop)
-                    strFile = lvwArchive.Items(i).SubItems(9).Text
+                    strFile = lvwArchive.Items(i).SubItems(RL_FILE_NAME).Text
                     ' File.Copy throws if the file already exists in the archive folder, so Delete
                     ' runs only after a successful copy and the source is never lost. Both paths
                     ' are joined by plain concatenation, so each must end with "\".
@@ -169,27 +169,25 @@ Public Class frmArchive
         'https://groups.google.com/forum/?fromgroups#!topic/microsoft.public.dotnet.languages.vb/CoEAUIUFzcA
         If Me.lvwArchive.SelectedItems.Count = 0 Then Exit Sub
 
-        Dim x As Integer
         Dim lvi As ListViewItem
-        Dim my_helpmsg As String = [String].Empty
-        x = CType(Me.lvwArchive.SelectedItems(0).Tag, Integer)
+        Dim strHelp As String = [String].Empty
 
         lvi = lvwArchive.SelectedItems(0)
         ' Assumes the list has at least ten columns. This text is shown when F1 is pressed on the
         ' list.
-        my_helpmsg = my_helpmsg & _
-            "Payer is " & lvi.Text & Chr(13) & Chr(10) & _
-            "Payee is " & lvi.SubItems(1).Text & Chr(13) & Chr(10) & _
-            "Payee ID is " & lvi.SubItems(2).Text & Chr(13) & Chr(10) & _
-            "Check Date is " & lvi.SubItems(3).Text & Chr(13) & Chr(10) & _
-            "Check / E F T Amount = " & lvi.SubItems(4).Text & Chr(13) & Chr(10) & _
-            "Check / E F T Type is " & lvi.SubItems(5).Text & Chr(13) & Chr(10) & _
-            "# of Claims in this remit is " & lvi.SubItems(6).Text & Chr(13) & Chr(10) & _
-            "Check / E F T # is " & lvi.SubItems(7).Text & Chr(13) & Chr(10) & _
-            "Version is " & lvi.SubItems(8).Text & Chr(13) & Chr(10) & _
-            "Filename is " & lvi.SubItems(9).Text & Chr(13) & Chr(10)
+        strHelp = strHelp & _
+            "Payer is " & lvi.Text & vbCrLf & _
+            "Payee is " & lvi.SubItems(RL_PAYEE_NAME).Text & vbCrLf & _
+            "Payee ID is " & lvi.SubItems(RL_PAYEE_ID).Text & vbCrLf & _
+            "Check Date is " & lvi.SubItems(RL_CHECK_DATE).Text & vbCrLf & _
+            "Check / E F T Amount = " & lvi.SubItems(RL_CHECK_AMOUNT).Text & vbCrLf & _
+            "Check / E F T Type is " & lvi.SubItems(RL_CHECK_TYPE).Text & vbCrLf & _
+            "# of Claims in this remit is " & lvi.SubItems(RL_CLAIM_COUNT).Text & vbCrLf & _
+            "Check / E F T # is " & lvi.SubItems(RL_CHECK_NUMBER).Text & vbCrLf & _
+            "Version is " & lvi.SubItems(RL_VERSION).Text & vbCrLf & _
+            "Filename is " & lvi.SubItems(RL_FILE_NAME).Text & vbCrLf
 
-        helpProvider1.SetHelpString(lvwArchive, my_helpmsg)
+        helpProvider1.SetHelpString(lvwArchive, strHelp)
 
     End Sub
 

@@ -47,7 +47,7 @@ Partial Public Class frmDelete
                 ' list beforehand keeps the checks from changing while DoEvents runs.
                 For i = 0 To intcount - 1
                     intIdx = lvwDelete.CheckedIndices(i)
-                    strMsg = lvwDelete.Items(intIdx).SubItems(9).Text
+                    strMsg = lvwDelete.Items(intIdx).SubItems(RL_FILE_NAME).Text
                     ' The file name is appended with no separator, so gstrDataPath must end with
                     ' one. Column 9 holds the name, the same column shown as "Filename is" in the
                     ' help text.
@@ -173,7 +173,6 @@ Partial Public Class frmDelete
 
     Private Sub SetRemitListHelp()
 
-        Dim intIdx As Integer
         Dim strMsg As String = String.Empty
         Dim objLvi As ListViewItem
 
@@ -182,25 +181,24 @@ Partial Public Class frmDelete
             Exit Sub
         End If
 
-        intIdx = CInt(lvwDelete.SelectedItems(0).Tag)
         objLvi = lvwDelete.SelectedItems(0)
 
         strMsg = strMsg & "Payer is " & objLvi.Text & vbCrLf & _
-                    "Payee is " & objLvi.SubItems(1).Text & vbCrLf & _
-                    "Payee ID is " & objLvi.SubItems(2).Text & vbCrLf & _
-                    "Check Date is " & objLvi.SubItems(3).Text & vbCrLf & _
-                    "Check / E F T Amount = " & objLvi.SubItems(4).Text & vbCrLf & _
-                    "Check / E F T Type is " & objLvi.SubItems(5).Text & vbCrLf & _
-                    "# of Claims in this remit is " & objLvi.SubItems(6).Text & vbCrLf & _
-                    "Check / E F T # is " & objLvi.SubItems(7).Text & vbCrLf & _
-                    "Version is " & objLvi.SubItems(8).Text & vbCrLf & _
-                    "Filename is " & objLvi.SubItems(9).Text & vbCrLf
+                    "Payee is " & objLvi.SubItems(RL_PAYEE_NAME).Text & vbCrLf & _
+                    "Payee ID is " & objLvi.SubItems(RL_PAYEE_ID).Text & vbCrLf & _
+                    "Check Date is " & objLvi.SubItems(RL_CHECK_DATE).Text & vbCrLf & _
+                    "Check / E F T Amount = " & objLvi.SubItems(RL_CHECK_AMOUNT).Text & vbCrLf & _
+                    "Check / E F T Type is " & objLvi.SubItems(RL_CHECK_TYPE).Text & vbCrLf & _
+                    "# of Claims in this remit is " & objLvi.SubItems(RL_CLAIM_COUNT).Text & vbCrLf & _
+                    "Check / E F T # is " & objLvi.SubItems(RL_CHECK_NUMBER).Text & vbCrLf & _
+                    "Version is " & objLvi.SubItems(RL_VERSION).Text & vbCrLf & _
+                    "Filename is " & objLvi.SubItems(RL_FILE_NAME).Text & vbCrLf
 
         helpProvider1.SetHelpString(lvwDelete, strMsg)
 
     End Sub
 
-    Private Sub lvwArchive_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwDelete.SelectedIndexChanged
+    Private Sub lvwDelete_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwDelete.SelectedIndexChanged
         SetRemitListHelp()
     End Sub
 

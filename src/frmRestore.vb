@@ -22,12 +22,11 @@ Partial Public Class frmRestore
         ' Looks for files in the archive folder and places them in the listview control
 
         Dim Col As Collection
-        Dim MyBool As Boolean
         Col = New Collection
 
         lvwRestore.Clear()
 
-        MyBool = GetRemitList(gstrArchivePath, lvwRestore, Col, False)
+        GetRemitList(gstrArchivePath, lvwRestore, Col, False)
         StatusBar1.Text = " File count :" & lvwRestore.Items.Count
 
         If lvwRestore.Items.Count > 0 Then
@@ -101,7 +100,7 @@ Partial Public Class frmRestore
                     ' CheckedIndices are positions in the full list. Column 9 holds the file name,
                     ' the same column the help text shows as "Filename".
                     iIndex = lvwRestore.CheckedIndices(I)
-                    strFileName = lvwRestore.Items(iIndex).SubItems(9).Text
+                    strFileName = lvwRestore.Items(iIndex).SubItems(RL_FILE_NAME).Text
                     ' Copy comes before delete so a failed copy leaves the archive file in place.
                     ' File.Copy does not overwrite, so a file already in the data folder stops the
                     ' loop there and later files stay archived.
@@ -169,27 +168,25 @@ Partial Public Class frmRestore
     ''' </summary>
     Private Sub SetRemitListHelp()
         Dim lvLitem As ListViewItem
-        Dim lIndex As Integer
         Dim strHelp As String = String.Empty
         If lvwRestore.SelectedItems.Count = 0 Then
             Return
         End If
-        lIndex = lvwRestore.SelectedItems(0).Tag
         lvLitem = lvwRestore.SelectedItems.Item(0)
         strHelp = strHelp + "Payer is " + lvLitem.Text
-        strHelp = strHelp & vbCrLf & "Payee is " + lvLitem.SubItems(1).Text
-        strHelp = strHelp & vbCrLf & "Payee ID is " + lvLitem.SubItems(2).Text
-        strHelp = strHelp & vbCrLf & "Check Date is " + lvLitem.SubItems(3).Text
-        strHelp = strHelp & vbCrLf & "Check / E F T Amount = " + lvLitem.SubItems(4).Text
-        strHelp = strHelp & vbCrLf & "Check / E F T Type is " + lvLitem.SubItems(5).Text
-        strHelp = strHelp & vbCrLf & "# of Claims in this remit is " + lvLitem.SubItems(6).Text
-        strHelp = strHelp & vbCrLf & "Check / E F T # is " + lvLitem.SubItems(7).Text
-        strHelp = strHelp & vbCrLf & "Version is " + lvLitem.SubItems(8).Text
-        strHelp = strHelp & vbCrLf & "Filename is " + lvLitem.SubItems(9).Text
+        strHelp = strHelp & vbCrLf & "Payee is " + lvLitem.SubItems(RL_PAYEE_NAME).Text
+        strHelp = strHelp & vbCrLf & "Payee ID is " + lvLitem.SubItems(RL_PAYEE_ID).Text
+        strHelp = strHelp & vbCrLf & "Check Date is " + lvLitem.SubItems(RL_CHECK_DATE).Text
+        strHelp = strHelp & vbCrLf & "Check / E F T Amount = " + lvLitem.SubItems(RL_CHECK_AMOUNT).Text
+        strHelp = strHelp & vbCrLf & "Check / E F T Type is " + lvLitem.SubItems(RL_CHECK_TYPE).Text
+        strHelp = strHelp & vbCrLf & "# of Claims in this remit is " + lvLitem.SubItems(RL_CLAIM_COUNT).Text
+        strHelp = strHelp & vbCrLf & "Check / E F T # is " + lvLitem.SubItems(RL_CHECK_NUMBER).Text
+        strHelp = strHelp & vbCrLf & "Version is " + lvLitem.SubItems(RL_VERSION).Text
+        strHelp = strHelp & vbCrLf & "Filename is " + lvLitem.SubItems(RL_FILE_NAME).Text
         strHelp = strHelp + vbCrLf
         helpProvider1.SetHelpString(lvwRestore, strHelp)
     End Sub
-    Private Sub lvwArchive_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwRestore.SelectedIndexChanged
+    Private Sub lvwRestore_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwRestore.SelectedIndexChanged
         SetRemitListHelp()
     End Sub
 
