@@ -382,7 +382,6 @@ SkipLine:
      Private Sub PrintTotals(ByVal ev As PrintPageEventArgs, ByVal ypos As Single)
       'Print grand totals
       Dim totFont As New Font("Courier New", 8, FontStyle.Bold)
-      Dim xpos As Single
       Dim line As String
       ' The totals sit two row heights below the last row, which leaves one empty row between
       ' them.
@@ -744,7 +743,6 @@ SkipLine:
      Private Sub PrintTotals(ByVal ev As PrintPageEventArgs, ByVal ypos As Single)
       'Print grand totals
       Dim totFont As New Font("Courier New", 8, FontStyle.Bold)
-      Dim xpos As Single
       Dim line As String
       ypos = ypos + ((printFont.GetHeight(ev.Graphics) + 2) * 2)
       'print amount totals  

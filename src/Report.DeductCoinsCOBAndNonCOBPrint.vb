@@ -19,7 +19,6 @@ Partial Module Report
             Dim orgline As String
             Dim lineA() As String
             Dim cnt As Integer
-            Dim newPos As Int16
 
             orgline = line
 
@@ -347,7 +346,6 @@ Partial Module Report
             Dim line_spacing As Single = 10
             Dim top_margin As Single = 175
             Dim rcd As String = Nothing
-            Dim printFormat As String
             Dim lines_page As Single = 42
             Dim lc As Integer
             Dim cfields As Collection
@@ -431,7 +429,6 @@ Partial Module Report
             Dim orgline As String
             Dim lineA() As String
             Dim cnt As Integer
-            Dim newPos As Int16
 
             orgline = line
 
@@ -677,7 +674,6 @@ Partial Module Report
             Dim line_spacing As Single = 10
             Dim top_margin As Single = 175
             Dim rcd As String = Nothing
-            Dim printFormat As String
             Dim lines_page As Single = 42
             Dim lc As Integer
             Dim cfields As Collection
@@ -749,7 +745,6 @@ Partial Module Report
             Dim orgline As String
             Dim lineA() As String
             Dim cnt As Integer
-            Dim newPos As Int16
 
             orgline = line
 

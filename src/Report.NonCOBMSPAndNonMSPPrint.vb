@@ -221,8 +221,7 @@ Partial Module Report
                 For Each pLine In rLine
                     ' Each field is drawn with the font, size and style carried on its own
                     ' PrintField. CInt rounds the size to a whole number.
-                    Dim FS As System.Drawing.FontStyle = CType(pLine.FontStyle, FontStyle)
-                    Dim newFont As New System.Drawing.Font(pLine.Font, CInt(pLine.FontSize), FS)
+                    Dim newFont As New System.Drawing.Font(pLine.Font, CInt(pLine.FontSize), pLine.FontStyle)
                     ev.Graphics.DrawString(pLine.Value, newFont, Brushes.Black, pLine.XPos, yPos, New StringFormat())
                     newFont.Dispose()
                 Next
@@ -529,8 +528,7 @@ Partial Module Report
                 End If
                 yPos = line + count * (printFont.GetHeight(ev.Graphics) + 2)
                 For Each pLine In rLine
-                    Dim FS As System.Drawing.FontStyle = CType(pLine.FontStyle, FontStyle)
-                    Dim newFont As New System.Drawing.Font(pLine.Font, CInt(pLine.FontSize), FS)
+                    Dim newFont As New System.Drawing.Font(pLine.Font, CInt(pLine.FontSize), pLine.FontStyle)
                     ev.Graphics.DrawString(pLine.Value, newFont, Brushes.Black, pLine.XPos, yPos, New StringFormat())
                     newFont.Dispose()
                 Next

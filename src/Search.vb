@@ -1277,7 +1277,7 @@ Module Search
         ' group matched and then decides which report is shown.
         Dim blnFoundInClaim, blnFound As Boolean
         Dim lngClaim As Long = 1
-        Dim ineLine, intGroup As Long
+        Dim lngLine, intGroup As Long
         Dim Criteria As String
         Dim clm As Claim            '(to hold current Claim)
         Dim ln As Ln           '(to hold current Line)
@@ -1340,8 +1340,8 @@ Module Search
                 Next
             End If
             'Check for presence of CARC at line level
-            For ineLine = 1 To clm.ClaimLine.Count
-                ln = CType(clm.ClaimLine.Item(ineLine), Ln)
+            For lngLine = 1 To clm.ClaimLine.Count
+                ln = CType(clm.ClaimLine.Item(lngLine), Ln)
 
                 If ln.GroupReason.Count > 0 Then
                     For intGroup = 1 To ln.GroupReason.Count
@@ -1367,7 +1367,7 @@ Module Search
                             SrchResult = New SearchResult
 
                             SrchResult.ClaimIndex = lngClaim
-                            SrchResult.LineNumber = ineLine
+                            SrchResult.LineNumber = lngLine
                             'Get rest of header level data for display 
                             Call GetHeaderLevelFields(clm, SrchResult)
                             ' This is assigned only after the header call above.
