@@ -88,14 +88,14 @@ Partial Module Report
 
                     ' Amounts use {0:#####0.00}, so 1234.5 gives 1234.50 and 0 gives 0.00, with no
                     ' grouping separator. The decimal mark follows the current culture.
-                    Dim strDOSStart, strDosEnd, strScbcService As String
+                    Dim strDOSStart, strDosEnd, strProcCodeOrNDC As String
                     strDOSStart = FormatANSIDate(x.FromDate)
                     strDosEnd = FormatANSIDate(x.ToDate)
 
                     If x.ProcedureCode = "" Then
-                        strScbcService = x.NDC
+                        strProcCodeOrNDC = x.NDC
                     Else
-                        strScbcService = x.ProcedureCode
+                        strProcCodeOrNDC = x.ProcedureCode
                     End If
 
                     'Insert 1st line
@@ -104,7 +104,7 @@ Partial Module Report
                             & pc.ClaimControlNumber & strField _
                             & String.Format("{0:00}", line) & strField _
                             & strDOSStart & "-" & strDosEnd & strField _
-                            & strScbcService & strField _
+                            & strProcCodeOrNDC & strField _
                             & String.Format("{0:#####0.00}", x.BilledAmount) & strField _
                             & String.Format("{0:#####0.00}", x.AllowedAmount) & strField _
                             & String.Format("{0:#####0.00}", dblDeductAmount) & strField _
@@ -190,7 +190,7 @@ Partial Module Report
                             & pc.ClaimControlNumber & strField _
                             & String.Format("{0:00}", line) & strField _
                             & strDOSStart & "-" & strDosEnd & strField _
-                            & strScbcService & strField _
+                            & strProcCodeOrNDC & strField _
                             & String.Format("{0:#####0.00}", x.BilledAmount) & strField _
                             & String.Format("{0:#####0.00}", x.AllowedAmount) & strField _
                             & String.Format("{0:#####0.00}", dblDeductAmount) & strField _
@@ -246,7 +246,7 @@ Partial Module Report
         Dim strField As String = "*" ' "*"
         Dim prevProvider As String  'Vars to keep track of Search Result collection index
         Dim indx As Long = 0
-        Dim strVals, strDegenerationPG, strStatus, strXOID As String
+        Dim strVals, strForwardedTo, strStatus, strCrossoverID As String
         Dim cSum As New Collection
         Dim cExport As New Collection
 
@@ -292,10 +292,6 @@ Partial Module Report
 
                 indx = indx + 1
 
-                Dim strDOSStart, strDosEnd As String
-                strDOSStart = FormatANSIDate(pc.FromDate)
-                strDosEnd = FormatANSIDate(pc.ToDate)
-
                 strVals = String.Format("{0:00000}", indx) & strField _
                         & pc.PatientControlNumber & strField _
                         & pc.PatientLastName & ", " & pc.PatientFirstName & strField _
@@ -309,8 +305,8 @@ Partial Module Report
 
                 cSum.Add(strVals)
 
-                strDegenerationPG = pc.ForwardedTo
-                strXOID = pc.COBCrossoverID
+                strForwardedTo = pc.ForwardedTo
+                strCrossoverID = pc.COBCrossoverID
 
                 ' strStatus is always set here, because only 19, 20 and 21 pass the filter above.
                 Select Case pc.ClaimStatusCD
@@ -324,15 +320,15 @@ Partial Module Report
 
                 ' For strings, "" and Nothing compare equal, so an absent ForwardedTo and an empty
                 ' one both show UNKNOWN.
-                If strDegenerationPG = "" Or strDegenerationPG = Nothing Then
+                If strForwardedTo = "" Or strForwardedTo = Nothing Then
                     strVals = strStatus & "forwarded to " & "UNKNOWN"
                 Else
-                    strVals = strStatus & "forwarded to " & strDegenerationPG
+                    strVals = strStatus & "forwarded to " & strForwardedTo
                 End If
                 ' The crossover ID is appended only when this version is loaded and the ID is
                 ' non-empty. It appears on the display row alone.
-                If Module1.gstrLoadedVersion = "005010X221A1" AndAlso strXOID <> Nothing Then
-                    strVals = strVals & " (" & strXOID & ")"
+                If Module1.gstrLoadedVersion = "005010X221A1" AndAlso strCrossoverID <> Nothing Then
+                    strVals = strVals & " (" & strCrossoverID & ")"
                 End If
 
                 cSum.Add(strVals)
@@ -426,10 +422,6 @@ Partial Module Report
                 gcolSearchResults.Add(objSearchResult)
 
                 indx = indx + 1
-
-                Dim strDOSStart, strDosEnd As String
-                strDOSStart = FormatANSIDate(pc.FromDate)
-                strDosEnd = FormatANSIDate(pc.ToDate)
 
                 'First line sums
                 strVals = String.Format("{0:00000}", indx) & strField _
@@ -530,10 +522,6 @@ Partial Module Report
                 gcolSearchResults.Add(objSearchResult)
 
                 indx = indx + 1
-
-                Dim strDOSStart, strDosEnd As String
-                strDOSStart = FormatANSIDate(pc.FromDate)
-                strDosEnd = FormatANSIDate(pc.ToDate)
 
                 'First line sums
                 strVals = String.Format("{0:00000}", indx) & strField _
