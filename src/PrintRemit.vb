@@ -899,20 +899,20 @@ Class PrintRemit
         On Error Resume Next
 
         Dim carstr, prvstr As String
-        Dim ClaimReason, reason3 As Boolean
+        Dim HasMoreRemarks, HasCorrectedMID As Boolean
         Dim t As String
         Dim TransactionRecord As Short
         Dim l As Integer = 1
-        Dim RcNum, ReasonCode, NumOfRecs, k As Short
-        Dim TmpStr1, TmpStr2, TmpStr3, TmpStr4, TmpStr5, TmpStr6, TmpStr7 As String
-        Dim BusScen1, BusScen2, CntlLine As String
+        Dim LineIndex, AdjIndex, AmountIndex, k As Short
+        Dim Adj2Code, Adj3Code, Adj2Amount, Adj3Amount, Adj2Qty, Adj3Qty, HcpiText As String
+        Dim Adj2Scenario, Adj3Scenario, CntlLine As String
         Dim LineCounter As Integer
 
         Dim rptln As New Collection
         Dim RsnLst As New Collection
         Dim Sub_Ln_Counter As Integer = 0
-        Dim ClmAdjCnt As Integer
-        Dim CB, RemarksCB As String
+        Dim BlankRowCount As Integer
+        Dim CorrectedMIDBlock, RemarksBlock As String
         Dim temp() As String
         Dim i As Integer
         Dim ClmScenario, ClmGrpRsn, ClmRsnAmt, GrpNRsn, OtherQual As String
@@ -987,9 +987,9 @@ Class PrintRemit
 
             ' Payer business contact
             If r.PayerBusName = Nothing And r.PayerBusEmail = Nothing And r.PayerBusTelephone = Nothing Then
-                ClmAdjCnt = 4
+                BlankRowCount = 4
             Else
-                ClmAdjCnt = 0
+                BlankRowCount = 0
 
                 t = "PAYER BUSINESS CONTACT INFORMATION:"
                 rptln.Add(t)
@@ -1000,7 +1000,7 @@ Class PrintRemit
                     rptln.Add(t)
                     Sub_Ln_Counter = Sub_Ln_Counter + 1
                 Else
-                    ClmAdjCnt = ClmAdjCnt + 1
+                    BlankRowCount = BlankRowCount + 1
                 End If
 
                 If r.PayerBusEmail <> Nothing Then
@@ -1008,7 +1008,7 @@ Class PrintRemit
                     rptln.Add(t)
                     Sub_Ln_Counter = Sub_Ln_Counter + 1
                 Else
-                    ClmAdjCnt = ClmAdjCnt + 1
+                    BlankRowCount = BlankRowCount + 1
                 End If
 
                 ' Only a 10-character number is printed, as (AAA)BBB-CCCC. Example: "5551234567"
@@ -1019,25 +1019,25 @@ Class PrintRemit
                     rptln.Add(t)
                     Sub_Ln_Counter = Sub_Ln_Counter + 1
                 Else
-                    ClmAdjCnt = ClmAdjCnt + 1
+                    BlankRowCount = BlankRowCount + 1
                 End If
             End If
             ' Adds one blank row plus one per missing contact row. The block is then always 5
             ' rows: heading, name, email, phone, blank. With no contact at all, 4 + 1 gives five
             ' blank rows.
             t = ""
-            ClmAdjCnt = ClmAdjCnt + 1
-            While ClmAdjCnt <> 0
+            BlankRowCount = BlankRowCount + 1
+            While BlankRowCount <> 0
                 rptln.Add(t)
                 Sub_Ln_Counter = Sub_Ln_Counter + 1
-                ClmAdjCnt = ClmAdjCnt - 1
+                BlankRowCount = BlankRowCount - 1
             End While
 
             ' Payer technical contact
             If r.PayerTechName = Nothing And r.PayerTechEmail = Nothing And r.PayerTechTelephone = Nothing Then
-                ClmAdjCnt = 4
+                BlankRowCount = 4
             Else
-                ClmAdjCnt = 0
+                BlankRowCount = 0
                 t = "PAYER TECHNICAL CONTACT INFORMATION:"
                 rptln.Add(t)
                 Sub_Ln_Counter = Sub_Ln_Counter + 1
@@ -1047,7 +1047,7 @@ Class PrintRemit
                     rptln.Add(t)
                     Sub_Ln_Counter = Sub_Ln_Counter + 1
                 Else
-                    ClmAdjCnt = ClmAdjCnt + 1
+                    BlankRowCount = BlankRowCount + 1
                 End If
 
                 If r.PayerTechEmail <> Nothing Then
@@ -1055,7 +1055,7 @@ Class PrintRemit
                     rptln.Add(t)
                     Sub_Ln_Counter = Sub_Ln_Counter + 1
                 Else
-                    ClmAdjCnt = ClmAdjCnt + 1
+                    BlankRowCount = BlankRowCount + 1
                 End If
 
                 If Len(r.PayerTechTelephone) = 10 Then
@@ -1064,16 +1064,16 @@ Class PrintRemit
                     rptln.Add(t)
                     Sub_Ln_Counter = Sub_Ln_Counter + 1
                 Else
-                    ClmAdjCnt = ClmAdjCnt + 1
+                    BlankRowCount = BlankRowCount + 1
                 End If
             End If
 
             t = ""
-            ClmAdjCnt = ClmAdjCnt + 1
-            While ClmAdjCnt <> 0
+            BlankRowCount = BlankRowCount + 1
+            While BlankRowCount <> 0
                 rptln.Add(t)
                 Sub_Ln_Counter = Sub_Ln_Counter + 1
-                ClmAdjCnt = ClmAdjCnt - 1
+                BlankRowCount = BlankRowCount - 1
             End While
         End If
 
@@ -1131,8 +1131,8 @@ Class PrintRemit
                 ' line may need.
                 LineCounter = 3
 
-                ClaimReason = False
-                reason3 = False
+                HasMoreRemarks = False
+                HasCorrectedMID = False
                 ThisClaimComplete = False
                 If .ForwardedTo <> Nothing Then
                     LineCounter = LineCounter + 1
@@ -1202,42 +1202,42 @@ Class PrintRemit
                 AddLineToReport(Sub_Ln_Counter, t, rptln)
                 t = ""
 
-                ' CB is always 44 wide, either 28 spaces + "MID:" + 12 characters or 44 spaces.
-                ' That keeps the remark codes at the same column on both branches.
+                ' CorrectedMIDBlock is always 44 wide, either 28 spaces + "MID:" + 12 characters or
+                ' 44 spaces. That keeps the remark codes at the same column on both branches.
                 If .CorrectedMID <> "" Then
-                    reason3 = True
+                    HasCorrectedMID = True
                     mvarCorrectedMID = Left(.CorrectedMID.PadRight(12), 12)
-                    CB = Space(28) & Hdr_MID & mvarCorrectedMID
+                    CorrectedMIDBlock = Space(28) & Hdr_MID & mvarCorrectedMID
                 Else
-                    reason3 = False
-                    CB = Space(44)
+                    HasCorrectedMID = False
+                    CorrectedMIDBlock = Space(44)
                 End If
 
                 If .RemarkCode3 <> "" Then
-                    ClaimReason = True
+                    HasMoreRemarks = True
                     mvarRemarkCode3 = ""
                     mvarRemarkCode4 = ""
                     mvarRemarkCode5 = ""
                     mvarRemarkCode3 = Left(.RemarkCode3.PadRight(6), 6)
                     mvarRemarkCode4 = Left(.RemarkCode4.PadRight(6), 6)
                     mvarRemarkCode5 = Left(.RemarkCode5.PadRight(6), 6)
-                    RemarksCB = mvarRemarkCode3 & mvarRemarkCode4 & mvarRemarkCode5
+                    RemarksBlock = mvarRemarkCode3 & mvarRemarkCode4 & mvarRemarkCode5
                     ' Three 6-character codes make 18 characters, left-padded to 69. This puts
                     ' them at the right edge of a 113-character row.
-                    RemarksCB = Left(RemarksCB.PadLeft(69), 69)
+                    RemarksBlock = Left(RemarksBlock.PadLeft(69), 69)
                 Else
-                    RemarksCB = ""
+                    RemarksBlock = ""
                 End If
 
-                If reason3 Or ClaimReason Then
-                    t = CB & RemarksCB
+                If HasCorrectedMID Or HasMoreRemarks Then
+                    t = CorrectedMIDBlock & RemarksBlock
                     AddLineToReport(Sub_Ln_Counter, t, rptln)
                     t = ""
                 End If
 
-                For RcNum = 1 To clm.ClaimLine.Count
+                For LineIndex = 1 To clm.ClaimLine.Count
                     Dim line As Ln
-                    line = DirectCast(clm.ClaimLine(RcNum), Ln)
+                    line = DirectCast(clm.ClaimLine(LineIndex), Ln)
                     With line
                         ' Tries in order: the line's NPI and provider, then the claim's NPI and
                         ' provider, then the header NPI, and finally the provider number.
@@ -1264,13 +1264,13 @@ Class PrintRemit
                         ' reason 1 or 2 is left out, since the DEDUCT and COINS columns already
                         ' show those amounts.
                         If .GroupCode.Count > 0 Then
-                            For ReasonCode = 1 To .GroupCode.Count
-                                If .GroupCode(ReasonCode) = "PR" Or .GroupCode(ReasonCode) = "CR" Then
-                                    If .GroupReason(ReasonCode) <> "1" And .GroupReason(ReasonCode) <> "2" Then
-                                        RsnLst.Add(ReasonCode)
+                            For AdjIndex = 1 To .GroupCode.Count
+                                If .GroupCode(AdjIndex) = "PR" Or .GroupCode(AdjIndex) = "CR" Then
+                                    If .GroupReason(AdjIndex) <> "1" And .GroupReason(AdjIndex) <> "2" Then
+                                        RsnLst.Add(AdjIndex)
                                     End If
                                 Else
-                                    RsnLst.Add(ReasonCode)
+                                    RsnLst.Add(AdjIndex)
                                 End If
                             Next
                         End If
@@ -1325,15 +1325,15 @@ Class PrintRemit
 
                         ' Every deductible entry is summed. Val reads a non-numeric entry as 0.
                         Dim DeductAmount As Decimal = 0.0
-                        For NumOfRecs = 1 To .DeductibleAmount.Count
-                            DeductAmount = DeductAmount + Val(.DeductibleAmount(NumOfRecs))
+                        For AmountIndex = 1 To .DeductibleAmount.Count
+                            DeductAmount = DeductAmount + Val(.DeductibleAmount(AmountIndex))
                         Next
                         mvarDeductibleAmount = String.Format("{0:#######0.00}", DeductAmount)
                         mvarDeductibleAmount = mvarDeductibleAmount.PadLeft(11)
 
                         Dim CoinsAmount As Decimal = 0.0
-                        For NumOfRecs = 1 To .CoInsuranceAmount.Count
-                            CoinsAmount = CoinsAmount + Val(.CoInsuranceAmount(NumOfRecs))
+                        For AmountIndex = 1 To .CoInsuranceAmount.Count
+                            CoinsAmount = CoinsAmount + Val(.CoInsuranceAmount(AmountIndex))
                         Next
                         mvarCoInsuranceAmount = String.Format("{0:#######0.00}", CoinsAmount)
                         mvarCoInsuranceAmount = mvarCoInsuranceAmount.PadLeft(11)
@@ -1359,26 +1359,26 @@ Class PrintRemit
 
                         ' Second and third adjustment of the line
                         CntlLine = ""
-                        TmpStr7 = ""
-                        TmpStr1 = ""
-                        TmpStr2 = ""
-                        TmpStr3 = ""
-                        TmpStr4 = ""
-                        TmpStr5 = ""
-                        TmpStr6 = ""
-                        BusScen1 = ""
-                        BusScen2 = ""
+                        HcpiText = ""
+                        Adj2Code = ""
+                        Adj3Code = ""
+                        Adj2Amount = ""
+                        Adj3Amount = ""
+                        Adj2Qty = ""
+                        Adj3Qty = ""
+                        Adj2Scenario = ""
+                        Adj3Scenario = ""
                         ' RsnLst(2) and RsnLst(3) hold the second and third adjustments. The first
                         ' adjustment is printed by BuildDetailLine2.
                         If RsnLst.Count > 1 Then
                             mvarGroupReasonCode = .GroupCode(RsnLst(2)) & "-" & .GroupReason(RsnLst(2))
                             mvarGroupReasonCode = Left(mvarGroupReasonCode.PadRight(8), 8)
-                            TmpStr1 = mvarGroupReasonCode
+                            Adj2Code = mvarGroupReasonCode
                             mvarReasonCodeAmount = String.Format("{0:#######0.00}", .GroupReasonAmount(RsnLst(2))).PadLeft(12)
-                            TmpStr3 = mvarReasonCodeAmount
+                            Adj2Amount = mvarReasonCodeAmount
                             mvarReasonCodeQty = String.Format("{0:######0.000}", .GroupReasonQty(RsnLst(2)))
                             mvarReasonCodeQty = FormatNumber(mvarReasonCodeQty, 3, , , TriState.False)
-                            TmpStr5 = mvarReasonCodeQty.PadLeft(12)
+                            Adj2Qty = mvarReasonCodeQty.PadLeft(12)
                             mvarCOREBusScenario = Codes.GetBusinessScenario(.GroupReason(RsnLst(2)), "Scenario")
                             If mvarCOREBusScenario <> "" Then
                                 ' Scenario codes are stored with an "s" suffix. The Contains check
@@ -1387,24 +1387,24 @@ Class PrintRemit
                                     gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                                 End If
                                 ' Zero-padded to two digits, so "3" prints as "03".
-                                BusScen1 = mvarCOREBusScenario.PadLeft(2, "0"c)
+                                Adj2Scenario = mvarCOREBusScenario.PadLeft(2, "0"c)
                             End If
 
                             If RsnLst.Count > 2 Then
                                 mvarGroupReasonCode = .GroupCode(RsnLst(3)) & "-" & .GroupReason(RsnLst(3))
                                 mvarGroupReasonCode = Left(mvarGroupReasonCode.PadRight(8), 8)
-                                TmpStr2 = mvarGroupReasonCode
+                                Adj3Code = mvarGroupReasonCode
                                 mvarReasonCodeAmount = String.Format("{0:#######0.00}", .GroupReasonAmount(RsnLst(3))).PadLeft(12)
-                                TmpStr4 = mvarReasonCodeAmount
+                                Adj3Amount = mvarReasonCodeAmount
                                 mvarReasonCodeQty = String.Format("{0:######0.000}", .GroupReasonQty(RsnLst(3)))
                                 mvarReasonCodeQty = FormatNumber(mvarReasonCodeQty, 3, , , TriState.False)
-                                TmpStr6 = mvarReasonCodeQty.PadLeft(12)
+                                Adj3Qty = mvarReasonCodeQty.PadLeft(12)
                                 mvarCOREBusScenario = Codes.GetBusinessScenario(.GroupReason(RsnLst(3)), "Scenario")
                                 If mvarCOREBusScenario <> "" Then
                                     If Not gcolDetailCodes.Contains(mvarCOREBusScenario & "s") Then
                                         gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                                     End If
-                                    BusScen2 = mvarCOREBusScenario.PadLeft(2, "0"c)
+                                    Adj3Scenario = mvarCOREBusScenario.PadLeft(2, "0"c)
                                 End If
                             End If
                         End If
@@ -1418,20 +1418,20 @@ Class PrintRemit
                         End If
 
                         If .HCPI1 <> Nothing Then
-                            TmpStr7 = "HCPI: " & .HCPI1
+                            HcpiText = "HCPI: " & .HCPI1
                             If .HCPI2 <> Nothing Then
-                                TmpStr7 = TmpStr7 & "  " & .HCPI2
+                                HcpiText = HcpiText & "  " & .HCPI2
                             End If
                             If .HCPI3 <> Nothing Then
-                                TmpStr7 = TmpStr7 & "  " & .HCPI3
+                                HcpiText = HcpiText & "  " & .HCPI3
                             End If
                             If .HCPI4 <> Nothing Then
-                                TmpStr7 = TmpStr7 & "  " & .HCPI4
+                                HcpiText = HcpiText & "  " & .HCPI4
                             End If
                             If .HCPI5 <> Nothing Then
-                                TmpStr7 = TmpStr7 & "  " & .HCPI5
+                                HcpiText = HcpiText & "  " & .HCPI5
                             End If
-                            TmpStr7 = TmpStr7.PadRight(72)
+                            HcpiText = HcpiText.PadRight(72)
                         End If
 
                         ' Pairs the left text (CNTL #, then HCPI) with the second and third
@@ -1439,52 +1439,52 @@ Class PrintRemit
                         ' adjustment 2. Row 2 holds HCPI (if CNTL # took row 1) or 72 spaces, plus
                         ' adjustment 3. String = Nothing is also true for "", so an empty part
                         ' counts as absent.
-                        If CntlLine = Nothing And TmpStr7 = Nothing And TmpStr1 = Nothing Then
+                        If CntlLine = Nothing And HcpiText = Nothing And Adj2Code = Nothing Then
                             t = ""
                         Else
-                            If CntlLine = Nothing And TmpStr1 = Nothing Then
-                                If TmpStr7 <> Nothing Then
-                                    t = TmpStr7
+                            If CntlLine = Nothing And Adj2Code = Nothing Then
+                                If HcpiText <> Nothing Then
+                                    t = HcpiText
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
                                 End If
                             End If
 
-                            If CntlLine <> Nothing And TmpStr1 = Nothing Then
+                            If CntlLine <> Nothing And Adj2Code = Nothing Then
                                 t = CntlLine
                                 AddLineToReport(Sub_Ln_Counter, t, rptln)
-                                If TmpStr7 <> Nothing Then
-                                    t = TmpStr7
+                                If HcpiText <> Nothing Then
+                                    t = HcpiText
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
                                 End If
                             End If
 
-                            If CntlLine <> Nothing And TmpStr1 <> Nothing Then
-                                t = CntlLine & TmpStr1 & " " & TmpStr3 & " " & TmpStr5 & "  " & BusScen1
+                            If CntlLine <> Nothing And Adj2Code <> Nothing Then
+                                t = CntlLine & Adj2Code & " " & Adj2Amount & " " & Adj2Qty & "  " & Adj2Scenario
                                 AddLineToReport(Sub_Ln_Counter, t, rptln)
-                                If TmpStr7 = Nothing And TmpStr2 = Nothing Then
+                                If HcpiText = Nothing And Adj3Code = Nothing Then
                                     t = ""
-                                ElseIf TmpStr7 <> Nothing And TmpStr2 = Nothing Then
-                                    t = TmpStr7
+                                ElseIf HcpiText <> Nothing And Adj3Code = Nothing Then
+                                    t = HcpiText
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
-                                ElseIf TmpStr7 = Nothing And TmpStr2 <> Nothing Then
-                                    t = Space(72) & TmpStr2 & " " & TmpStr4 & " " & TmpStr6 & "  " & BusScen2
+                                ElseIf HcpiText = Nothing And Adj3Code <> Nothing Then
+                                    t = Space(72) & Adj3Code & " " & Adj3Amount & " " & Adj3Qty & "  " & Adj3Scenario
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
-                                ElseIf TmpStr7 <> Nothing And TmpStr2 <> Nothing Then
-                                    t = TmpStr7 & TmpStr2 & " " & TmpStr4 & " " & TmpStr6 & "  " & BusScen2
+                                ElseIf HcpiText <> Nothing And Adj3Code <> Nothing Then
+                                    t = HcpiText & Adj3Code & " " & Adj3Amount & " " & Adj3Qty & "  " & Adj3Scenario
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
                                 End If
                             End If
 
-                            If CntlLine = Nothing And TmpStr1 <> Nothing Then
-                                If TmpStr7 = Nothing Then
-                                    t = Space(72) & TmpStr1 & " " & TmpStr3 & " " & TmpStr5 & "  " & BusScen1
+                            If CntlLine = Nothing And Adj2Code <> Nothing Then
+                                If HcpiText = Nothing Then
+                                    t = Space(72) & Adj2Code & " " & Adj2Amount & " " & Adj2Qty & "  " & Adj2Scenario
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
-                                ElseIf TmpStr7 <> Nothing Then
-                                    t = TmpStr7 & TmpStr1 & " " & TmpStr3 & " " & TmpStr5 & "  " & BusScen1
+                                ElseIf HcpiText <> Nothing Then
+                                    t = HcpiText & Adj2Code & " " & Adj2Amount & " " & Adj2Qty & "  " & Adj2Scenario
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
                                 End If
-                                If TmpStr2 <> Nothing Then
-                                    t = Space(72) & TmpStr2 & " " & TmpStr4 & " " & TmpStr6 & "  " & BusScen2
+                                If Adj3Code <> Nothing Then
+                                    t = Space(72) & Adj3Code & " " & Adj3Amount & " " & Adj3Qty & "  " & Adj3Scenario
                                     AddLineToReport(Sub_Ln_Counter, t, rptln)
                                 End If
                             End If
@@ -1494,14 +1494,14 @@ Class PrintRemit
                         If RsnLst.Count > 3 Then
                             ' From the fourth adjustment on, each one gets its own row, indented
                             ' 72 so it lines up with the CARC columns.
-                            For ReasonCode = 4 To RsnLst.Count
-                                mvarReasonCodeAmount = String.Format("{0:#######0.00}", .GroupReasonAmount(RsnLst(ReasonCode))).PadLeft(12)
-                                mvarGroupReasonCode = .GroupCode(RsnLst(ReasonCode)) & "-" & .GroupReason(RsnLst(ReasonCode))
+                            For AdjIndex = 4 To RsnLst.Count
+                                mvarReasonCodeAmount = String.Format("{0:#######0.00}", .GroupReasonAmount(RsnLst(AdjIndex))).PadLeft(12)
+                                mvarGroupReasonCode = .GroupCode(RsnLst(AdjIndex)) & "-" & .GroupReason(RsnLst(AdjIndex))
                                 mvarGroupReasonCode = Left(mvarGroupReasonCode.PadRight(8), 8)
-                                mvarReasonCodeQty = String.Format("{0:######0.000}", .GroupReasonQty(RsnLst(ReasonCode)))
+                                mvarReasonCodeQty = String.Format("{0:######0.000}", .GroupReasonQty(RsnLst(AdjIndex)))
                                 mvarReasonCodeQty = FormatNumber(mvarReasonCodeQty, 3, , , TriState.False)
                                 mvarReasonCodeQty = mvarReasonCodeQty.PadLeft(12)
-                                mvarCOREBusScenario = Codes.GetBusinessScenario(.GroupReason(RsnLst(ReasonCode)), "Scenario")
+                                mvarCOREBusScenario = Codes.GetBusinessScenario(.GroupReason(RsnLst(AdjIndex)), "Scenario")
                                 If mvarCOREBusScenario <> "" Then
                                     If Not gcolDetailCodes.Contains(mvarCOREBusScenario & "s") Then
                                         gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
@@ -1656,22 +1656,22 @@ Class PrintRemit
         MonitorClaimBreak(Sub_Ln_Counter, rptln, 1, t)
         t = "GLOSSARY : GROUP, REASON, MOA, REMARK AND REASON CODES, CORE BUSINESS SCENARIOS"
         MonitorClaimBreak(Sub_Ln_Counter, rptln, 1, t, False, False)
-        Dim ProcCode, Message As String
+        Dim GlossaryCode, Message As String
         Dim LC, RN As Integer
-        Dim BackLineCol As Collection
+        Dim GlossaryRows As Collection
         Dim MsgLine As String = String.Empty
         For k = 1 To gcolCodes.Count
-            ProcCode = gcolCodes.Item(k)
-            Message = Codes.GetCodeVerbage(ProcCode, "Message")
+            GlossaryCode = gcolCodes.Item(k)
+            Message = Codes.GetCodeVerbage(GlossaryCode, "Message")
             ' Removes every lowercase "c" and "p" from the key and turns each "s" into " (BS)".
             ' Example: "03s" prints as "03 (BS)".
-            ProcCode = Replace(ProcCode, "c", "")
-            ProcCode = Replace(ProcCode, "p", "")
-            ProcCode = Replace(ProcCode, "s", " (BS)")
+            GlossaryCode = Replace(GlossaryCode, "c", "")
+            GlossaryCode = Replace(GlossaryCode, "p", "")
+            GlossaryCode = Replace(GlossaryCode, "s", " (BS)")
             Message = Replace(Message, vbNewLine, "")
             temp = Split(Message, " ")
             LC = temp.GetUpperBound(0)
-            BackLineCol = New Collection
+            GlossaryRows = New Collection
             Dim lineChrCount As Integer = 0
             ' Wraps the glossary text at 100 characters, counting each word plus one space.
             ' Example: "A BB" counts 2 + 3 = 5.
@@ -1681,7 +1681,7 @@ Class PrintRemit
                     ' On overflow the finished row is flushed, and i is stepped back so the same
                     ' word starts the next row.
                     i = i - 1
-                    BackLineCol.Add(MsgLine)
+                    GlossaryRows.Add(MsgLine)
                     lineChrCount = 0
                     MsgLine = ""
                 Else
@@ -1690,22 +1690,22 @@ Class PrintRemit
             Next
 
             If MsgLine <> "" Then
-                BackLineCol.Add(MsgLine)
+                GlossaryRows.Add(MsgLine)
                 MsgLine = ""
             End If
 
-            For RN = 1 To BackLineCol.Count
+            For RN = 1 To GlossaryRows.Count
                 If RN = 1 Then
                     ' The first row shows the code padded to 6 plus 4 spaces. Later rows indent 10
                     ' spaces, so the text lines up.
-                    ProcCode = ProcCode.PadRight(6) & "    " & BackLineCol.Item(RN)
-                    MonitorClaimBreak(Sub_Ln_Counter, rptln, 1, ProcCode, False, False)
+                    GlossaryCode = GlossaryCode.PadRight(6) & "    " & GlossaryRows.Item(RN)
+                    MonitorClaimBreak(Sub_Ln_Counter, rptln, 1, GlossaryCode, False, False)
                 Else
-                    ProcCode = "".PadRight(6) & "    " & BackLineCol.Item(RN)
-                    MonitorClaimBreak(Sub_Ln_Counter, rptln, 1, ProcCode, False, False)
+                    GlossaryCode = "".PadRight(6) & "    " & GlossaryRows.Item(RN)
+                    MonitorClaimBreak(Sub_Ln_Counter, rptln, 1, GlossaryCode, False, False)
                 End If
             Next
-            BackLineCol = Nothing
+            GlossaryRows = Nothing
         Next
         Return rptln
 
