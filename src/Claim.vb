@@ -772,7 +772,7 @@ Class Claim
 
         ' A fixed carriage return and line feed pair, so every line of the report ends the same
         ' way whatever the caller's default is.
-        Dim strCRLF As String = Chr(13) & Chr(10)
+        Dim strCRLF As String = vbCrLf
 
         ' The two leading line breaks leave a blank line between this claim and whatever the
         ' caller wrote before it.

@@ -663,7 +663,7 @@ Friend Class ClaimDetail
         ' is added only by the first ShowDetail call; every later claim gets only its own block.
         Static boolHeaderDone As Boolean = False
 
-        Dim prop As New Microsoft.VisualBasic.Collection
+        Dim DetailLines As New Microsoft.VisualBasic.Collection
         Dim cnt As Integer
         Dim y As Short
         Dim ii As Short
@@ -675,9 +675,9 @@ Friend Class ClaimDetail
         Dim Claim As Claim
         Dim ProviderLn As Ln
         Dim GroupCodes As Microsoft.VisualBasic.Collection
-        Dim Guides As String
-        Dim cdo As Object
-        Dim cdoInfo As Object
+        Dim DetailLine As String
+        Dim IdQual As Object
+        Dim IdInfo As Object
         Dim intIdx As Integer
         Dim grpnon As String
         Dim strService As String
@@ -687,9 +687,8 @@ Friend Class ClaimDetail
         Dim TotalPaid As Decimal
         Dim cnt1 As Short
         Dim CorrectedMIDLine As String
-        Dim Remit As Remit
-        Dim ProviderHdrName As String
-        Dim MemberAddress As String
+        Dim ProviderCityLine As String
+        Dim CarrierCityLine As String
         Dim FormattedDate As String
         Dim RemarkLine As String
         Dim corrected As Boolean = False
@@ -704,35 +703,35 @@ Friend Class ClaimDetail
 
         If boolHeaderDone = False Then
 
-            MemberAddress = r.CarrierCity & ", " & r.CarrierState & " " & r.CarrierZip
-            ProviderHdrName = r.ProviderCity & ", " & r.ProviderState & " " & r.ProviderZip
+            CarrierCityLine = r.CarrierCity & ", " & r.CarrierState & " " & r.CarrierZip
+            ProviderCityLine = r.ProviderCity & ", " & r.ProviderState & " " & r.ProviderZip
             ' CheckDate is read as CCYYMMDD: characters 5-6 are the month, 7-8 the day and 1-4 the
             ' year, giving MM/DD/CCYY. A shorter value gives only the parts it holds.
             FormattedDate = Mid(r.CheckDate, 5, 2) & "/" & Mid(r.CheckDate, 7, 2) & "/" & Microsoft.VisualBasic.Left(r.CheckDate, 4)
 
             'Build the Member Remittance
-            Guides = Microsoft.VisualBasic.Left(r.CarrierName.PadRight(60), 60) & "MEDICARE".PadLeft(54)
-            prop.Add(Guides)
-            Guides = Microsoft.VisualBasic.Left(r.CarrierAddr1.PadRight(55), 55) & "REMITTANCE".PadLeft(59)
-            prop.Add(Guides)
+            DetailLine = Microsoft.VisualBasic.Left(r.CarrierName.PadRight(60), 60) & "MEDICARE".PadLeft(54)
+            DetailLines.Add(DetailLine)
+            DetailLine = Microsoft.VisualBasic.Left(r.CarrierAddr1.PadRight(55), 55) & "REMITTANCE".PadLeft(59)
+            DetailLines.Add(DetailLine)
 
             ' Both branches add two lines: either address 2 with ADVICE followed by
             ' city/state/zip, or city/state/zip with ADVICE followed by a blank. Each labelled
             ' line is 55 + 59 = 114 characters wide, like the 60 + 54 line above.
             If r.CarrierAddr2 > "" Then
-                Guides = Microsoft.VisualBasic.Left(r.CarrierAddr2.PadRight(55), 55) & "ADVICE".PadLeft(59)
-                prop.Add(Guides)
-                Guides = Microsoft.VisualBasic.Left(MemberAddress, 55)
-                prop.Add(Guides)
+                DetailLine = Microsoft.VisualBasic.Left(r.CarrierAddr2.PadRight(55), 55) & "ADVICE".PadLeft(59)
+                DetailLines.Add(DetailLine)
+                DetailLine = Microsoft.VisualBasic.Left(CarrierCityLine, 55)
+                DetailLines.Add(DetailLine)
             Else
-                Guides = Microsoft.VisualBasic.Left(MemberAddress.PadRight(55), 55) & "ADVICE".PadLeft(59)
-                prop.Add(Guides)
-                Guides = ""
-                prop.Add(Guides)
+                DetailLine = Microsoft.VisualBasic.Left(CarrierCityLine.PadRight(55), 55) & "ADVICE".PadLeft(59)
+                DetailLines.Add(DetailLine)
+                DetailLine = ""
+                DetailLines.Add(DetailLine)
             End If
 
-            Guides = r.CarrierTelephone
-            prop.Add(Guides)
+            DetailLine = r.CarrierTelephone
+            DetailLines.Add(DetailLine)
 
             'Handle the ALR & BU (Payer Info) Segment
             'New for 5010
@@ -741,14 +740,14 @@ Friend Class ClaimDetail
                 ' The URL line is printed only for 1 to 50 characters. Otherwise two blank lines
                 ' keep the block at the same two-line height.
                 If Len(r.PayerURL) > 0 And Len(r.PayerURL) < 51 Then
-                    Guides = "PAYER'S WEB SITE: " & r.PayerURL
-                    prop.Add(Guides)
-                    Guides = ""
-                    prop.Add(Guides)
+                    DetailLine = "PAYER'S WEB SITE: " & r.PayerURL
+                    DetailLines.Add(DetailLine)
+                    DetailLine = ""
+                    DetailLines.Add(DetailLine)
                 Else
-                    Guides = ""
-                    prop.Add(Guides)
-                    prop.Add(Guides)
+                    DetailLine = ""
+                    DetailLines.Add(DetailLine)
+                    DetailLines.Add(DetailLine)
                 End If
 
                 'Payer's Business Contact Info
@@ -756,22 +755,22 @@ Friend Class ClaimDetail
                     cnt = 4
                 Else
                     cnt = 0
-                    Guides = "PAYER BUSINESS CONTACT INFORMATION:"
-                    prop.Add(Guides)
+                    DetailLine = "PAYER BUSINESS CONTACT INFORMATION:"
+                    DetailLines.Add(DetailLine)
 
 
                     'Payer's Business Name (PER02 & 03)
                     If r.PayerBusName <> Nothing Then
-                        Guides = r.PayerBusName
-                        prop.Add(Guides)
+                        DetailLine = r.PayerBusName
+                        DetailLines.Add(DetailLine)
                     Else
                         cnt = cnt + 1
                     End If
 
                     'Payer's Business Email Address (PER06)
                     If r.PayerBusEmail <> Nothing Then
-                        Guides = r.PayerBusEmail
-                        prop.Add(Guides)
+                        DetailLine = r.PayerBusEmail
+                        DetailLines.Add(DetailLine)
                     Else
                         cnt = cnt + 1
                     End If
@@ -779,25 +778,25 @@ Friend Class ClaimDetail
                     'Payer's Business Telephone Number (PER04)
                     Select Case Len(r.PayerBusTelephone)
                         Case Is = 10
-                            Guides = "(" & Microsoft.VisualBasic.Left(r.PayerBusTelephone, 3) & ")" & Mid(r.PayerBusTelephone, 4, 3) & "-" & Microsoft.VisualBasic.Right(r.PayerBusTelephone, 4)
+                            DetailLine = "(" & Microsoft.VisualBasic.Left(r.PayerBusTelephone, 3) & ")" & Mid(r.PayerBusTelephone, 4, 3) & "-" & Microsoft.VisualBasic.Right(r.PayerBusTelephone, 4)
                             If Len(r.PayerBusExt) > 0 Then
-                                Guides = Guides & " ext. " & r.PayerBusExt
+                                DetailLine = DetailLine & " ext. " & r.PayerBusExt
                             End If
-                            prop.Add(Guides)
+                            DetailLines.Add(DetailLine)
                         Case Else
                             cnt = cnt + 1
                     End Select
                 End If
 
                 'Add Blank Lines if Lines Missing from Payer's Business Info
-                Guides = ""
+                DetailLine = ""
                 ' The business contact block always fills five lines. With no contact data, 4 + 1
                 ' gives five blank lines. Otherwise the heading, the present items and (missing +
                 ' 1) blanks add up to 1 + (3 - m) + (m + 1) = 5; for example, with no e-mail that
                 ' is heading, name, phone and two blanks.
                 cnt = cnt + 1
                 While cnt
-                    prop.Add(Guides)
+                    DetailLines.Add(DetailLine)
                     cnt = cnt - 1
                 End While
 
@@ -806,22 +805,22 @@ Friend Class ClaimDetail
                     cnt = 4
                 Else
                     cnt = 0
-                    Guides = "PAYER TECHNICAL CONTACT INFORMATION:"
-                    prop.Add(Guides)
+                    DetailLine = "PAYER TECHNICAL CONTACT INFORMATION:"
+                    DetailLines.Add(DetailLine)
 
 
                     'Payer's Technical Name (PER02 & 03)
                     If r.PayerTechName <> Nothing Then
-                        Guides = r.PayerTechName
-                        prop.Add(Guides)
+                        DetailLine = r.PayerTechName
+                        DetailLines.Add(DetailLine)
                     Else
                         cnt = cnt + 1
                     End If
 
                     'Payer's Technical Email Address (PER06)
                     If r.PayerTechEmail <> Nothing Then
-                        Guides = r.PayerTechEmail
-                        prop.Add(Guides)
+                        DetailLine = r.PayerTechEmail
+                        DetailLines.Add(DetailLine)
                     Else
                         cnt = cnt + 1
                     End If
@@ -829,23 +828,23 @@ Friend Class ClaimDetail
                     'Payer's Technical Telephone Number (PER04)
                     Select Case Len(r.PayerTechTelephone)
                         Case Is = 10
-                            Guides = "(" & Microsoft.VisualBasic.Left(r.PayerTechTelephone, 3) & ")" & Mid(r.PayerTechTelephone, 4, 3) & "-" & Microsoft.VisualBasic.Right(r.PayerTechTelephone, 4)
+                            DetailLine = "(" & Microsoft.VisualBasic.Left(r.PayerTechTelephone, 3) & ")" & Mid(r.PayerTechTelephone, 4, 3) & "-" & Microsoft.VisualBasic.Right(r.PayerTechTelephone, 4)
                             If Len(r.PayerTechExt) > 0 Then
-                                Guides = Guides & " ext. " & r.PayerTechExt
+                                DetailLine = DetailLine & " ext. " & r.PayerTechExt
                             End If
-                            prop.Add(Guides)
+                            DetailLines.Add(DetailLine)
                         Case Else
                             cnt = cnt + 1
                     End Select
                 End If
 
                 'Add Blank Lines if Lines Missing from Payer's Technical Info
-                Guides = ""
+                DetailLine = ""
                 ' Same five-line rule as the business block, so the provider header that follows
                 ' starts at the same row whatever technical contact data exists.
                 cnt = cnt + 1
                 While cnt
-                    prop.Add(Guides)
+                    DetailLines.Add(DetailLine)
                     cnt = cnt - 1
                 End While
             End If
@@ -854,39 +853,38 @@ Friend Class ClaimDetail
             If r.NPI > "" Then
                 ' 60 + 20 + "NPI #:" + 11 and 60 + 20 + "PROVIDER #:" + 6 both put the value at
                 ' column 98. DATE: (5 + 12) and PAGE #: (7 + 10) use the same offset.
-                Guides = Microsoft.VisualBasic.Left(r.ProviderName.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "NPI #:" & Microsoft.VisualBasic.Space(11) & Microsoft.VisualBasic.Left(r.NPI, 17)
-                prop.Add(Guides)
+                DetailLine = Microsoft.VisualBasic.Left(r.ProviderName.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "NPI #:" & Microsoft.VisualBasic.Space(11) & Microsoft.VisualBasic.Left(r.NPI, 17)
+                DetailLines.Add(DetailLine)
             Else
-                Guides = Microsoft.VisualBasic.Left(r.ProviderName.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "PROVIDER #:" & Microsoft.VisualBasic.Space(6) & Microsoft.VisualBasic.Left(r.ProviderNumber, 17)
-                prop.Add(Guides)
+                DetailLine = Microsoft.VisualBasic.Left(r.ProviderName.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "PROVIDER #:" & Microsoft.VisualBasic.Space(6) & Microsoft.VisualBasic.Left(r.ProviderNumber, 17)
+                DetailLines.Add(DetailLine)
             End If
 
-            Guides = Microsoft.VisualBasic.Left(r.ProviderAddr1.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "DATE:" & Microsoft.VisualBasic.Space(12) & FormattedDate
-            prop.Add(Guides)
+            DetailLine = Microsoft.VisualBasic.Left(r.ProviderAddr1.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "DATE:" & Microsoft.VisualBasic.Space(12) & FormattedDate
+            DetailLines.Add(DetailLine)
 
             ' Both branches add two lines, so CHECK/EFT # always lands on the same row of the
             ' header.
             If r.ProviderAddr2 > "" Then
-                Guides = Microsoft.VisualBasic.Left(r.ProviderAddr2.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "PAGE #:" & "          " & "1"
-                prop.Add(Guides)
-                Guides = Microsoft.VisualBasic.Left(ProviderHdrName, 60)
-                prop.Add(Guides)
+                DetailLine = Microsoft.VisualBasic.Left(r.ProviderAddr2.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "PAGE #:" & "          " & "1"
+                DetailLines.Add(DetailLine)
+                DetailLine = Microsoft.VisualBasic.Left(ProviderCityLine, 60)
+                DetailLines.Add(DetailLine)
             Else
-                Guides = Microsoft.VisualBasic.Left(ProviderHdrName.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "PAGE #:" & "          " & "1"
-                prop.Add(Guides)
-                Guides = ""
-                prop.Add(Guides)
+                DetailLine = Microsoft.VisualBasic.Left(ProviderCityLine.PadRight(60), 60) & Microsoft.VisualBasic.Space(20) & "PAGE #:" & "          " & "1"
+                DetailLines.Add(DetailLine)
+                DetailLine = ""
+                DetailLines.Add(DetailLine)
             End If
 
-            Guides = ""
-            prop.Add(Guides)
-            Guides = "CHECK/EFT #:" & Microsoft.VisualBasic.Space(5) & r.TraceNumber
-            prop.Add(Guides)
+            DetailLine = ""
+            DetailLines.Add(DetailLine)
+            DetailLine = "CHECK/EFT #:" & Microsoft.VisualBasic.Space(5) & r.TraceNumber
+            DetailLines.Add(DetailLine)
             boolHeaderDone = True
         End If
 
         'Begin the Job
-        Remit = r
         Claim = r.Claim(ClaimIDX)
         With Claim
             corrected = False
@@ -894,18 +892,18 @@ Friend Class ClaimDetail
 
             ' The leading CR LF inside the same entry puts a blank line before each claim's column
             ' headings without adding another collection item.
-            Guides = Chr(13) & Chr(10) & Header1
-            prop.Add(Guides)
-            Guides = Header2
-            prop.Add(Guides)
-            Guides = UnderScore
-            prop.Add(Guides)
+            DetailLine = vbCrLf & Header1
+            DetailLines.Add(DetailLine)
+            DetailLine = Header2
+            DetailLines.Add(DetailLine)
+            DetailLine = UnderScore
+            DetailLines.Add(DetailLine)
 
             'NAME:
-            Guides = Trim(.PatientLastName) & ", " & Trim(.PatientFirstName)
+            DetailLine = Trim(.PatientLastName) & ", " & Trim(.PatientFirstName)
             ' Fixed widths for the claim line: name 22, MID 12, ACNT 20 and ICN 14, each followed
             ' by one space, and ASG 3. Longer values are cut.
-            mvarFormattedName = Microsoft.VisualBasic.Left(Guides.PadRight(22), 22) & " "
+            mvarFormattedName = Microsoft.VisualBasic.Left(DetailLine.PadRight(22), 22) & " "
 
             'MID:
             mvarPatientMID = Microsoft.VisualBasic.Left((Claim.PatientMID & "").PadRight(12), 12) & " "
@@ -946,14 +944,14 @@ Friend Class ClaimDetail
             End If
 
             'NAME:, MID:, ACNT:, ICN:, ASG:, MOA:, mvarRemarkCode1, mvarRemarkCode2
-            Guides = Hdr_NAME & mvarFormattedName & Hdr_MID & mvarPatientMID & _
+            DetailLine = Hdr_NAME & mvarFormattedName & Hdr_MID & mvarPatientMID & _
                      Hdr_ACNT & mvarPatientControlNumber & _
                      Hdr_ICN & mvarClaimControlNumber & Hdr_ASG & mvarASG & _
                      Hdr_MOA & mvarRemarkCode1 & mvarRemarkCode2
-            prop.Add(Guides)
+            DetailLines.Add(DetailLine)
 
             'Add the Corrected MID Line
-            Guides = ""
+            DetailLine = ""
 
             If Claim.CorrectedMID <> "" Then
                 corrected = True
@@ -987,9 +985,9 @@ Friend Class ClaimDetail
 
             'Either Case relocate the data, this ensures the data is ready
             If corrected = True Or Other = True Then
-                Guides = CorrectedMIDLine & RemarkLine
-                prop.Add(Guides)
-                Guides = ""
+                DetailLine = CorrectedMIDLine & RemarkLine
+                DetailLines.Add(DetailLine)
+                DetailLine = ""
             End If
 
             For cnt1 = 1 To .ClaimLine.Count
@@ -1131,22 +1129,22 @@ Friend Class ClaimDetail
                     'Compile The First Claim Line
                     If .ProcedureQual = "N4" Then
                         'Changed 6/7/2011 to accomodate the wider NDC numbers.
-                        Guides = mvarPerformingProvider & " " & mvarFromDate & " " & mvarToDate & " " & mvarPlaceOfService & " " & _
+                        DetailLine = mvarPerformingProvider & " " & mvarFromDate & " " & mvarToDate & " " & mvarPlaceOfService & " " & _
                                  mvarNDC & " " & strService & " " & mvarBilledAmount & " " & mvarAllowedAmount & " " & _
                                  mvarDeductibleAmount & " " & mvarCoInsuranceAmount & "  " & mvarPaidAmount
                     Else
-                        Guides = mvarPerformingProvider & " " & mvarFromDate & " " & mvarToDate & " " & mvarPlaceOfService & " " & _
+                        DetailLine = mvarPerformingProvider & " " & mvarFromDate & " " & mvarToDate & " " & mvarPlaceOfService & " " & _
                                  mvarProcMod & " " & strService & " " & mvarBilledAmount & " " & mvarAllowedAmount & " " & _
                                  mvarDeductibleAmount & " " & mvarCoInsuranceAmount & "  " & mvarPaidAmount
                     End If
-                    prop.Add(Guides)
-                    Guides = ""
+                    DetailLines.Add(DetailLine)
+                    DetailLine = ""
 
                     'Second line
-                    Guides = BuildDetailLine2(groupcodes, ProviderLn, strService)
-                    If Guides > "" Then
-                        prop.Add(Guides)
-                        Guides = ""
+                    DetailLine = BuildDetailLine2(groupcodes, ProviderLn, strService)
+                    If DetailLine > "" Then
+                        DetailLines.Add(DetailLine)
+                        DetailLine = ""
                     End If
 
                     Dim codes1 As String = ""
@@ -1236,57 +1234,57 @@ Friend Class ClaimDetail
                     ' unset and empty both count as absent. codes2 is set only when codes1 is, so
                     ' no branch has to handle codes2 without codes1.
                     If cntl = Nothing And hcpi = Nothing And codes1 = Nothing Then
-                        Guides = ""
+                        DetailLine = ""
                     Else
                         If cntl = Nothing And codes1 = Nothing Then
                             If hcpi <> Nothing Then
-                                Guides = hcpi
-                                prop.Add(Guides)
+                                DetailLine = hcpi
+                                DetailLines.Add(DetailLine)
                             End If
                         End If
 
                         If cntl <> Nothing And codes1 = Nothing Then
-                            Guides = cntl
-                            prop.Add(Guides)
+                            DetailLine = cntl
+                            DetailLines.Add(DetailLine)
 
                             If hcpi <> Nothing Then
-                                Guides = hcpi
-                                prop.Add(Guides)
+                                DetailLine = hcpi
+                                DetailLines.Add(DetailLine)
                             End If
                         End If
 
                         If cntl <> Nothing And codes1 <> Nothing Then
-                            Guides = cntl & codes1 & " " & grp1General & " " & service1 & "  " & scen1
-                            prop.Add(Guides)
+                            DetailLine = cntl & codes1 & " " & grp1General & " " & service1 & "  " & scen1
+                            DetailLines.Add(DetailLine)
 
                             'Try to place the HCPI first.
                             If hcpi = Nothing And codes2 = Nothing Then
-                                Guides = ""
+                                DetailLine = ""
                             ElseIf hcpi <> Nothing And codes2 = Nothing Then
-                                Guides = hcpi
-                                prop.Add(Guides)
+                                DetailLine = hcpi
+                                DetailLines.Add(DetailLine)
                             ElseIf hcpi = Nothing And codes2 <> Nothing Then
-                                Guides = Microsoft.VisualBasic.Space(72) & codes2 & " " & grp2General & " " & service2 & "  " & scen2
-                                prop.Add(Guides)
+                                DetailLine = Microsoft.VisualBasic.Space(72) & codes2 & " " & grp2General & " " & service2 & "  " & scen2
+                                DetailLines.Add(DetailLine)
                             ElseIf hcpi <> Nothing And codes2 <> Nothing Then
-                                Guides = hcpi & codes2 & " " & grp2General & " " & service2 & "  " & scen2
-                                prop.Add(Guides)
+                                DetailLine = hcpi & codes2 & " " & grp2General & " " & service2 & "  " & scen2
+                                DetailLines.Add(DetailLine)
                             End If
 
                         End If
 
                         If cntl = Nothing And codes1 <> Nothing Then
                             If hcpi = Nothing Then
-                                Guides = Microsoft.VisualBasic.Space(72) & codes1 & " " & grp1General & " " & service1 & "  " & scen1
-                                prop.Add(Guides)
+                                DetailLine = Microsoft.VisualBasic.Space(72) & codes1 & " " & grp1General & " " & service1 & "  " & scen1
+                                DetailLines.Add(DetailLine)
                             ElseIf hcpi <> Nothing Then
-                                Guides = hcpi & codes1 & " " & grp1General & " " & service1 & "  " & scen1
-                                prop.Add(Guides)
+                                DetailLine = hcpi & codes1 & " " & grp1General & " " & service1 & "  " & scen1
+                                DetailLines.Add(DetailLine)
                             End If
 
                             If codes2 <> Nothing Then
-                                Guides = Microsoft.VisualBasic.Space(72) & codes2 & " " & grp2General & " " & service2 & "  " & scen2
-                                prop.Add(Guides)
+                                DetailLine = Microsoft.VisualBasic.Space(72) & codes2 & " " & grp2General & " " & service2 & "  " & scen2
+                                DetailLines.Add(DetailLine)
                             End If
                         End If
                     End If
@@ -1309,7 +1307,7 @@ Friend Class ClaimDetail
                                 End If
                                 mvarCOREBusScenario = mvarCOREBusScenario.PadLeft(2, "0")
                             End If
-                            prop.Add(Microsoft.VisualBasic.Space(72) & mvarGroupReasonCode & " " & mvarReasonCodeAmount & " " & mvarReasonCodeQty & "  " & mvarCOREBusScenario)
+                            DetailLines.Add(Microsoft.VisualBasic.Space(72) & mvarGroupReasonCode & " " & mvarReasonCodeAmount & " " & mvarReasonCodeQty & "  " & mvarCOREBusScenario)
                         Next
                     End If
                 End With
@@ -1326,12 +1324,12 @@ Friend Class ClaimDetail
             mvarTotalCoInsuranceAmount = String.Format("{0:#######0.00}", .TotalCoInsuranceAmount).PadLeft(11)
             mvarTotalProviderPaidAmount = String.Format("{0:#######0.00}", .TotalProviderPaidAmount).PadLeft(12)
 
-            Guides = Hdr_PT_RESP & mvarPatientResponsibility & Microsoft.VisualBasic.Space(3) & Hdr_CARC_TOTAL & _
+            DetailLine = Hdr_PT_RESP & mvarPatientResponsibility & Microsoft.VisualBasic.Space(3) & Hdr_CARC_TOTAL & _
                      mvarTotalGroupCDAmount & Microsoft.VisualBasic.Space(2) & Hdr_CLAIM_TOTALS & mvarTotalBilledAmount & " " & _
                      mvarTotalAllowedAmount & " " & mvarTotalDeductAmount & " " & mvarTotalCoInsuranceAmount & "  " & mvarTotalProviderPaidAmount
 
-            prop.Add(Guides)
-            Guides = ""
+            DetailLines.Add(DetailLine)
+            DetailLine = ""
             mvarTotalAdjInterestAmount = String.Format("{0:#######0.00}", Claim.TotalAdjInterestAmount).PadLeft(11)
 
             mvarTotalAdjLateFilingAmt = String.Format("{0:#######0.00}", Claim.TotalAdjLateFilingAmount).PadLeft(11)
@@ -1344,12 +1342,12 @@ Friend Class ClaimDetail
 
             ' 23 + 11 + 15 + 11 + 23 + 11 + 10 + 11 characters: interest, late filing charge and
             ' net amounts with their labels.
-            Guides = Hdr_ADJ_TO_TOTALS_PREV_PD & Microsoft.VisualBasic.Space(11) & Hdr_INTEREST & mvarTotalAdjInterestAmount & _
+            DetailLine = Hdr_ADJ_TO_TOTALS_PREV_PD & Microsoft.VisualBasic.Space(11) & Hdr_INTEREST & mvarTotalAdjInterestAmount & _
                      Hdr_LATE_FILING_CHARGE & mvarTotalAdjLateFilingAmt & _
                      Hdr_NET & mvarNetAmount
 
-            prop.Add(Guides)
-            Guides = ""
+            DetailLines.Add(DetailLine)
+            DetailLine = ""
 
             ' Claim-level adjustments. grpIdx starts at 0 on every call and indexes the claim's
             ' parallel GroupNReason, GroupCode, GroupReason and GroupReasonAmount collections from
@@ -1383,20 +1381,20 @@ Friend Class ClaimDetail
 
                 ' 72 + 8 + 1 + 12 + 15 puts the scenario at column 109. That is the same column as
                 ' on line-level adjustment rows (72 + 8 + 1 + 12 + 1 + 12 + 2).
-                Guides = Microsoft.VisualBasic.Space(72) & GrpCD & " " & grpAmount & Microsoft.VisualBasic.Space(15) & grpScenario
-                prop.Add(Guides)
+                DetailLine = Microsoft.VisualBasic.Space(72) & GrpCD & " " & grpAmount & Microsoft.VisualBasic.Space(15) & grpScenario
+                DetailLines.Add(DetailLine)
             Next
             ' The FORWARDED TO label is 34 characters, so the crossover ID on the next line is
             ' indented 34 to sit under the value.
             If .ForwardedTo <> Nothing Then
-                Guides = "CLAIM INFORMATION FORWARDED TO:   " & .ForwardedTo
-                prop.Add(Guides)
+                DetailLine = "CLAIM INFORMATION FORWARDED TO:   " & .ForwardedTo
+                DetailLines.Add(DetailLine)
                 ' The crossover ID line is added only for the 005010X221A1 version.
                 If gstrLoadedVersion = "005010X221A1" Then
-                    Guides = Microsoft.VisualBasic.Space(34) & .COBCrossoverID
-                    prop.Add(Guides)
+                    DetailLine = Microsoft.VisualBasic.Space(34) & .COBCrossoverID
+                    DetailLines.Add(DetailLine)
                 End If
-                Guides = ""
+                DetailLine = ""
             End If
 
             'Handle the NM1 Segment with "PRP" Qualifier
@@ -1405,11 +1403,11 @@ Friend Class ClaimDetail
             'Corrected Priority Payer ID (NM109)
             If gstrLoadedVersion = "005010X221A1" Then
                 If .CorrectedPriorityPayerName <> Nothing Then
-                    Guides = "CORRECTED PRIORITY PAYER INFO :   " & .CorrectedPriorityPayerName
-                    prop.Add(Guides)
-                    Guides = Microsoft.VisualBasic.Space(34) & .CorrectedPriorityPayerID
-                    prop.Add(Guides)
-                    Guides = ""
+                    DetailLine = "CORRECTED PRIORITY PAYER INFO :   " & .CorrectedPriorityPayerName
+                    DetailLines.Add(DetailLine)
+                    DetailLine = Microsoft.VisualBasic.Space(34) & .CorrectedPriorityPayerID
+                    DetailLines.Add(DetailLine)
+                    DetailLine = ""
                 End If
             End If
 
@@ -1419,19 +1417,19 @@ Friend Class ClaimDetail
             ' indented 34 so the values line up.
             For Each otherclaimelement In .OtherClaimIdQual
                 codecnt = codecnt + 1
-                cdo = .OtherClaimIdQual(codecnt)
-                cdoInfo = .OtherClaimIdInfo(codecnt)
+                IdQual = .OtherClaimIdQual(codecnt)
+                IdInfo = .OtherClaimIdInfo(codecnt)
 
                 If codecnt = 1 Then
-                    Guides = "OTHER CLAIM REL IDENTIFICATION:   " & "(" & cdo & ") " & cdoInfo
+                    DetailLine = "OTHER CLAIM REL IDENTIFICATION:   " & "(" & IdQual & ") " & IdInfo
                 Else
-                    Guides = Microsoft.VisualBasic.Space(34) & "(" & cdo & ") " & cdoInfo
+                    DetailLine = Microsoft.VisualBasic.Space(34) & "(" & IdQual & ") " & IdInfo
                 End If
-                prop.Add(Guides)
+                DetailLines.Add(DetailLine)
             Next
 
         End With
-        ShowDetail = prop
+        ShowDetail = DetailLines
 
     End Function
 
