@@ -444,7 +444,6 @@ Module Module1
         End Sub
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-            Dim returnVal As Integer = 0
             Dim x1 As Integer
             Dim y1 As Integer
             If viewAscending = True Then

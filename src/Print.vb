@@ -51,7 +51,6 @@ Public Class Print
 
             Dim count As Integer = 0
 
-            Dim ypos As Single = 0F
             Dim pagesize As Single
             Dim startpos, yPos1 As Single
             Dim printLine As String
@@ -147,9 +146,8 @@ Public Class Print
         Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
 
             Dim count As Integer = 0
-            Dim ypos As Single = 0F
             Dim lastLine As Integer
-            Dim ypos1, xpos, xpos1 As Single
+            Dim ypos1, xpos, ytop As Single
             Dim pageLines As Single
             Dim printLine As String
             Dim strLines() As String
@@ -159,7 +157,7 @@ Public Class Print
             Dim lastPageLine As Long
 
             xpos = 60
-            xpos1 = 60
+            ytop = 60
             printLine = Nothing
             ' Rows per page come from a fixed height of 1000 units, not from MarginBounds. With a
             ' line height of 11 this is 1000/11 - 2, about 88.9. Passing it to DetermineLastLine
@@ -214,7 +212,7 @@ Public Class Print
                     Me.splitClaim = False
                     Me.splitHeading = False
                 Else
-                    ypos1 = xpos1 + count * Me.printFont.GetHeight(ev.Graphics)
+                    ypos1 = ytop + count * Me.printFont.GetHeight(ev.Graphics)
 
                     'Print to Screen
                     ev.Graphics.DrawString(printLine, Me.printFont, _
@@ -240,7 +238,7 @@ Public Class Print
             If Me.splitClaim And Me.rtbLineCount < lastLine Then
                 Dim printPhrase As String = Space(100) & "Continued..."
                 count += 1
-                ypos1 = xpos1 + count * Me.printFont.GetHeight(ev.Graphics)
+                ypos1 = ytop + count * Me.printFont.GetHeight(ev.Graphics)
                 ev.Graphics.DrawString(printPhrase, Me.printFont, _
                         System.Drawing.Brushes.Black, _
                         xpos, ypos1, New StringFormat())
@@ -266,13 +264,12 @@ Public Class Print
 
         Private Function DetermineLastLine(ByVal lineCount As Long, ByVal linesPerPage As Integer) As Long
             '-- DEFINE the last line to be printed on the page
-            Dim lastLine, firstLine As Long
+            Dim lastLine, lastTextLine As Long
             Dim pageStart As Integer
             Dim nextLine As String
             Dim claimReset As String = "REND-PROV"
             Dim foundReset As Boolean = False
-            ' firstLine holds the last index of Lines, not the first.
-            firstLine = rtbText.Lines.GetUpperBound(0)
+            lastTextLine = rtbText.Lines.GetUpperBound(0)
             ' pageStart is the index of the first line that would fall on the next page. Four rows
             ' are given up to the claim heading after a split. Example: from index 120 with 89
             ' rows per page it is 209, or 205 after a split.
@@ -280,9 +277,9 @@ Public Class Print
             If Me.splitHeading Then pageStart = pageStart - 4
 
             '-- LAST PAGE and SPLIT Check
-            If pageStart > firstLine Then
+            If pageStart > lastTextLine Then
                 'this is the last page
-                lastLine = firstLine
+                lastLine = lastTextLine
                 Return lastLine
             End If
 
@@ -292,7 +289,7 @@ Public Class Print
                 'Check to see if the glossary lies within this page and if so set last line to two lines above the first glossary line
                 'GlossaryStart global variable updated to email function to update the total nubmer of actual report lines.
                 If glossaryStart = 0 Then
-                    Me.glossaryStart = FindGlossary(firstLine)
+                    Me.glossaryStart = FindGlossary(lastTextLine)
                 End If
                 ' If the glossary heading would fall within the last three rows of the page, the
                 ' page ends just before the GLOSSARY: line so that it starts the next page.
@@ -355,7 +352,7 @@ Public Class Print
             Dim page As String
             Dim st1 As String
             Dim ypos1 As Single = 0F
-            Dim xpos1 As Single = 0F
+            Dim ytop As Single = 0F
             Dim headingCounter As Single = 1
 
             pageCount = pageCount + 1
@@ -371,7 +368,7 @@ Public Class Print
             st1 = Mid(r.CarrierName.PadRight(60), 1, 60) & "MEDICARE".PadLeft(54)
 
             'Print the First Line
-            ypos1 = xpos1 + headingCounter * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + headingCounter * Me.printFont.GetHeight(ev.Graphics)
             ev.Graphics.DrawString(st1, Me.printFont, _
                         System.Drawing.Brushes.Black, _
                         60, ypos1, New StringFormat())
@@ -386,7 +383,7 @@ Public Class Print
 
             'Print Line 2
             headingCounter += 1
-            ypos1 = xpos1 + headingCounter * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + headingCounter * Me.printFont.GetHeight(ev.Graphics)
             ev.Graphics.DrawString(st1, Me.printFont, _
                         System.Drawing.Brushes.Black, _
                         60, ypos1, New StringFormat())
@@ -397,7 +394,7 @@ Public Class Print
 
             'Print Line 3
             headingCounter += 1
-            ypos1 = xpos1 + headingCounter * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + headingCounter * Me.printFont.GetHeight(ev.Graphics)
             ev.Graphics.DrawString(st1, Me.printFont, _
                         System.Drawing.Brushes.Black, _
                         60, ypos1, New StringFormat())
@@ -413,16 +410,16 @@ Public Class Print
 
             Dim ypos1 As Single = 0F
             Dim strLine As String
-            Dim xpos1, ypos As Single
+            Dim ytop, ypos As Single
 
-            xpos1 = 4
+            ytop = 4
             ypos = 5
 
             ' The Next Line is the Claim Column Headings
             strLine = "REND-PROV  SERV-DATE  POS PD-PROC/MODS        PD-NOS      BILLED     ALLOWED      DEDUCT       COINS       PROV-PD"
             ' These rows sit at 4 plus 5 to 8 line heights, in the four body rows that
             ' pd_PrintPage leaves empty after a split.
-            ypos1 = xpos1 + ypos * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + ypos * Me.printFont.GetHeight(ev.Graphics)
 
             ev.Graphics.DrawString(strLine, Me.printFont, _
                         System.Drawing.Brushes.Black, _
@@ -431,7 +428,7 @@ Public Class Print
             'The next line is the remark codes columns
             ypos += 1
             strLine = "RARC                                         SUB-NOS    SUB-PROC        GRP/CARC     CARC-AMT      ADJ-QTY  BS"
-            ypos1 = xpos1 + ypos * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + ypos * Me.printFont.GetHeight(ev.Graphics)
 
             ev.Graphics.DrawString(strLine, Me.printFont, _
                         System.Drawing.Brushes.Black, _
@@ -440,7 +437,7 @@ Public Class Print
             'The next line is the underline
             ypos += 1
             strLine = "____________________________________________________________________________________________________________________"
-            ypos1 = xpos1 + ypos * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + ypos * Me.printFont.GetHeight(ev.Graphics)
 
             ev.Graphics.DrawString(strLine, Me.printFont, _
                         System.Drawing.Brushes.Black, _
@@ -449,7 +446,7 @@ Public Class Print
             'The next line is the Continued Message
             ypos += 1
             strLine = "...Continued"
-            ypos1 = xpos1 + ypos * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + ypos * Me.printFont.GetHeight(ev.Graphics)
 
             ev.Graphics.DrawString(strLine, Me.printFont, _
                         System.Drawing.Brushes.Black, _
@@ -462,21 +459,18 @@ Public Class Print
             Dim ctr As Integer = 0
             Dim nextLine As String
             Dim CompareString As String = "GLOSSARY:"
-            Dim targetLine As Integer
 
             ' Finds the first line starting with GLOSSARY: and returns the index just above it, so
             ' a page can end there. Only indices below reportLines are scanned.
             Do While ctr < reportLines
                 nextLine = Strings.Left(rtbText.Lines(ctr), Len(CompareString))
                 If nextLine = CompareString Then
-                    targetLine = ctr - 1
-                    Return targetLine
+                    Return ctr - 1
                 End If
                 ctr += 1
             Loop
             ' No glossary gives 0, so the next page looks for it again.
-            targetLine = 0
-            Return targetLine
+            Return 0
 
         End Function
 
@@ -518,9 +512,8 @@ Public Class Print
 
             Dim count As Integer = 0
             Dim xpos As Single = 75
-            Dim ypos As Single = 0F
             Dim ypos1 As Single = 0F
-            Dim xpos1 As Single = 100F
+            Dim ytop As Single = 100F
             Dim pagesize As Single
             Dim printLine As String = Nothing
             Dim rpttitle As String
@@ -536,7 +529,7 @@ Public Class Print
             printLine = "Import Exception Summary" & Now.ToString.PadLeft(35) & rpttitle.PadLeft(35)
 
             'Print Report Title
-            ypos1 = xpos1 + count * Me.printFont.GetHeight(ev.Graphics)
+            ypos1 = ytop + count * Me.printFont.GetHeight(ev.Graphics)
             ev.Graphics.DrawString(printLine, Me.printFont, _
                     System.Drawing.Brushes.Black, _
                     xpos, ypos1, New StringFormat())
@@ -555,7 +548,7 @@ Public Class Print
 
                     Exit Do
                 End If
-                ypos1 = xpos1 + count * Me.printFont.GetHeight(ev.Graphics)
+                ypos1 = ytop + count * Me.printFont.GetHeight(ev.Graphics)
 
                 'Print to Screen
                 ev.Graphics.DrawString(printLine, Me.printFont, _

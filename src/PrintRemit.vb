@@ -902,7 +902,6 @@ Class PrintRemit
         Dim HasMoreRemarks, HasCorrectedMID As Boolean
         Dim t As String
         Dim TransactionRecord As Short
-        Dim l As Integer = 1
         Dim LineIndex, AdjIndex, AmountIndex, k As Short
         Dim Adj2Code, Adj3Code, Adj2Amount, Adj3Amount, Adj2Qty, Adj3Qty, HcpiText As String
         Dim Adj2Scenario, Adj3Scenario, CntlLine As String
@@ -1758,7 +1757,6 @@ Class PrintRemit
     ''' come after it.
     ''' </summary>
     Private Sub MonitorClaimBreak(ByRef LnCounter As Integer, ByRef rptln As Collection, ByVal PredictedLineCountToBeAdded As Integer, ByVal NewLineToBeAdded As String, Optional ByVal DoContinued As Boolean = False, Optional ByVal DoClaimHeader As Boolean = True)
-        Dim LnColumn As String = ""
 
         If NewLineToBeAdded <> "***" Then
             rptln.Add(NewLineToBeAdded)
@@ -2013,7 +2011,6 @@ Class PrintRemit
 
         Static n As Single
 
-        Dim topMargin As Single = 50
 
         Dim yPos As Single = 0
         Dim LinesPerPage As Integer

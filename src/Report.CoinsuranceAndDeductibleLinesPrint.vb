@@ -55,7 +55,6 @@ Partial Module Report
      Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
       Dim loopCount As Integer = 0
       Dim endLine As Long
-      Dim leftmargin As Single = 10
       Dim line As String
       Dim infields As Integer
       ' A topmargin of 175 puts the first row just below the column heading, which PrintHeading
@@ -447,7 +446,6 @@ SkipLine:
      Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
       Dim loopCount As Integer = 0
       Dim endLine As Long
-      Dim leftmargin As Single = 10
       Dim line As String
       Dim infields As Integer
       Dim topmargin As Single = 175
@@ -804,7 +802,6 @@ SkipLine:
      Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
       Dim loopCount As Integer = 0
       Dim endLine As Long
-      Dim leftmargin As Single = 10
       Dim line As String
       Dim infields As Integer
       Dim topmargin As Single = 175

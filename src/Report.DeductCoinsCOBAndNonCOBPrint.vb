@@ -343,7 +343,6 @@ Partial Module Report
             Dim ypos As Single = 0
             Dim i As Integer = 0
             Dim card_total_line As Long
-            Dim line_spacing As Single = 10
             Dim top_margin As Single = 175
             Dim rcd As String = Nothing
             Dim lines_page As Single = 42
@@ -671,7 +670,6 @@ Partial Module Report
             Dim ypos As Single = 0
             Dim i As Integer = 0
             Dim card_total_line As Long
-            Dim line_spacing As Single = 10
             Dim top_margin As Single = 175
             Dim rcd As String = Nothing
             Dim lines_page As Single = 42

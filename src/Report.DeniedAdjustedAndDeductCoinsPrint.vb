@@ -21,7 +21,6 @@ Partial Module Report
 			'Format line and add to collection to be printed out.
 			Dim i As Integer
 			Dim lns() As String
-			Dim temp As String = line
 			Dim P As New PrintField
 			Dim rptLine As New Collection
 			' Split keeps empty fields, so "a**b" still gives three elements and the column
@@ -338,7 +337,6 @@ Partial Module Report
 			Dim xk As Integer = 0 'Line counter on page
 			Dim y2 As Single = 0
 			Dim l As Long
-			Dim xStart As Single = 10
 			Dim xColStart As Single = 175
 			Dim line As String = Nothing
 			' Fixed number of detail rows per page below the column heading.
@@ -420,7 +418,6 @@ Partial Module Report
 			'Format line and add to collection to be printed out.
 			Dim i As Integer
 			Dim lns() As String
-			Dim temp As String = line
 			Dim P As New PrintField
 			Dim rptLine As New Collection
 			lns = Split(line, "*") 'Move each data element to a field in the collection.
@@ -707,7 +704,6 @@ Partial Module Report
 			Dim xk As Integer = 0 'Line counter on page
 			Dim y2 As Single = 0
 			Dim l As Long
-			Dim xStart As Single = 10
 			Dim xColStart As Single = 175
 			Dim line As String = Nothing
 			Dim linesOnPage As Single = 42

@@ -192,7 +192,6 @@ Partial Module Report
             Dim f As Integer = 0
             Dim pLine As PrintField
             Dim rLine As Collection
-            Dim xOffset As Single = 10
             Dim line As Single = 175
             Dim lineStr As String = Nothing
             LinesPerPage = 42
@@ -506,7 +505,6 @@ Partial Module Report
             Dim f As Integer = 0
             Dim pLine As PrintField
             Dim rLine As Collection
-            Dim xOffset As Single = 10
             Dim line As Single = 175
             Dim lineStr As String = Nothing
             LinesPerPage = 42

@@ -80,7 +80,6 @@ Partial Module Report
         ''' </summary>
         Private Function FormatPrintLine(ByRef line As String) As Object
             Dim pfs As Collection = New Collection()
-            Dim origline As String = line
 
             Dim flds() As String = Split(line, "*", , CompareMethod.Binary)
             Dim ub As Integer = flds.GetUpperBound(0)

@@ -245,8 +245,6 @@ Partial Module Report
                 '----------------------------------------
                 ' print the other adjustment information
                 '----------------------------------------
-                Dim sFromDate As String = Module1.FormatANSIDate(c.FromDate)
-                Dim sToDate As String = Module1.FormatANSIDate(c.ToDate)
 
                 If c.PerformingProvider = "" Then
                     current_ProviderNumber = r.ProviderNumber

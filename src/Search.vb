@@ -310,7 +310,6 @@ Module Search
         'Check for valid entry and determine entry format  
         Dim strMonth As String = CStr(Val(Left(SD, 2)))
         Dim strDay As String = CStr(Val(Mid(SD, 3, 2)))
-        Dim strYear As String = Right(SD, 2)
         Dim strSDate As String
         If Not IsNumeric(SD) Then
             Call DisplayErrorMsg(7)
@@ -354,7 +353,6 @@ Module Search
 
         'convert UserDate to Julian Date 
         UserDate = CDate(SD)
-        Dim User As String = Replace(CStr(UserDate), "/", "")
         Dim Year As String
         ' This builds a yyddd number. For 10 Feb 2024, day of year is 41, Year is "24", Julian
         ' pads to "041", and JDate becomes 24041.

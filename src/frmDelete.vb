@@ -80,11 +80,7 @@ Partial Public Class frmDelete
 
     Private Sub GetList()
 
-        Dim colRemitList As New Collection
-        Dim oListBuild As New WindowsApplication1.ListBuild
-
-        Dim objListBuild As WindowsApplication1.ListBuild
-        objListBuild = oListBuild
+        Dim objListBuild As New WindowsApplication1.ListBuild
         objListBuild.BuildRemitListView(lvwDelete, gcolRemitList)
 
         StatusBar1.Text = " File count :" & lvwDelete.Items.Count
