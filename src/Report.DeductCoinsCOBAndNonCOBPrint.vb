@@ -220,39 +220,39 @@ Partial Module Report
             rhs = "Generated: " & Now
             ev.Graphics.DrawString(rhs, printFontN, Brushes.Black, 470, 25, New StringFormat())
 
-            Dim hlx, vly As Integer
-            hlx = 5
-            vly = 100
+            Dim labelX, valueX As Integer
+            labelX = 5
+            valueX = 100
 
             ltext = "Carrier: "
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 50, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 50, New StringFormat())
             rhs = r.CarrierName
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 50, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 50, New StringFormat())
 
             ltext = "Payee #:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 70, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 70, New StringFormat())
             ' A non-empty NPI is preferred. An empty NPI falls back to the provider number.
             If r.NPI > "" Then
                 rhs = r.NPI
             Else
                 rhs = r.ProviderNumber
             End If
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 70, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 70, New StringFormat())
 
             ltext = "Payee Name:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 90, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 90, New StringFormat())
             rhs = r.ProviderName
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 90, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 90, New StringFormat())
 
             ltext = "Chk Date:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 110, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 110, New StringFormat())
             rhs = FormatANSIDate(r.CheckDate)
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 110, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 110, New StringFormat())
 
             ltext = "Chk/EFT #:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 130, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 130, New StringFormat())
             rhs = r.TraceNumber
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 130, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 130, New StringFormat())
 
             ' This is a single heading string in an 8-point monospaced font. Its column starts
             ' only line up with the XPos values in FormatPrintLine as long as both are kept in
@@ -342,7 +342,7 @@ Partial Module Report
             Dim pfields As PrintField
             Dim ypos As Single = 0
             Dim i As Integer = 0
-            Dim card_total_line As Long
+            Dim lastLineToPrint As Long
             Dim top_margin As Single = 175
             Dim rcd As String = Nothing
             Dim lines_page As Single = 42
@@ -389,7 +389,7 @@ Partial Module Report
                     f.Dispose()
                 Next pfields
 
-                If lineCount = card_total_line Then
+                If lineCount = lastLineToPrint Then
                     lineCount += 1
                     Exit Do
                 End If
@@ -530,38 +530,38 @@ Partial Module Report
             rhs = "Generated: " & Now
             ev.Graphics.DrawString(rhs, printFontN, Brushes.Black, 470, 25, New StringFormat())
 
-            Dim hlx, vly As Integer
-            hlx = 5
-            vly = 100
+            Dim labelX, valueX As Integer
+            labelX = 5
+            valueX = 100
 
             ltext = "Carrier: "
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 50, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 50, New StringFormat())
             rhs = r.CarrierName
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 50, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 50, New StringFormat())
 
             ltext = "Payee #:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 70, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 70, New StringFormat())
             If r.NPI > "" Then
                 rhs = r.NPI
             Else
                 rhs = r.ProviderNumber
             End If
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 70, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 70, New StringFormat())
 
             ltext = "Payee Name:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 90, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 90, New StringFormat())
             rhs = r.ProviderName
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 90, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 90, New StringFormat())
 
             ltext = "Chk Date:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 110, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 110, New StringFormat())
             rhs = FormatANSIDate(r.CheckDate)
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 110, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 110, New StringFormat())
 
             ltext = "Chk/EFT #:"
-            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, hlx, 130, New StringFormat())
+            ev.Graphics.DrawString(ltext, printFontH, Brushes.Black, labelX, 130, New StringFormat())
             rhs = r.TraceNumber
-            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, vly, 130, New StringFormat())
+            ev.Graphics.DrawString(rhs, printFontL, Brushes.Black, valueX, 130, New StringFormat())
 
             rhs = "Seq#"
             xpos = 5
@@ -669,7 +669,7 @@ Partial Module Report
             Dim pfields As PrintField
             Dim ypos As Single = 0
             Dim i As Integer = 0
-            Dim card_total_line As Long
+            Dim lastLineToPrint As Long
             Dim top_margin As Single = 175
             Dim rcd As String = Nothing
             Dim lines_page As Single = 42
@@ -708,7 +708,7 @@ Partial Module Report
                     f.Dispose()
                 Next pfields
 
-                If lineCount = card_total_line Then
+                If lineCount = lastLineToPrint Then
                     lineCount += 1
                     Exit Do
                 End If

@@ -334,10 +334,10 @@ Partial Module Report
 		Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As _
 		System.Drawing.Printing.PrintPageEventArgs)
 			' The PrintPage event is raised for each page to be printed.
-			Dim xk As Integer = 0 'Line counter on page
+			Dim pageLine As Integer = 0 'Line counter on page
 			Dim y2 As Single = 0
-			Dim l As Long
-			Dim xColStart As Single = 175
+			Dim lastLineToPrint As Long
+			Dim yStart As Single = 175
 			Dim line As String = Nothing
 			' Fixed number of detail rows per page below the column heading.
 			Dim linesOnPage As Single = 42
@@ -349,7 +349,7 @@ Partial Module Report
 			rc = rpt.Count
 
 			PrintHeading(ev)
-			Do While xk < linesOnPage
+			Do While pageLine < linesOnPage
 				If lineCount > rc Then 'End of report
 					line = Nothing
 					Exit Do
@@ -360,11 +360,11 @@ Partial Module Report
 
 				RL = FormatPrintLine(line)
 
-				' Row position is 175 plus xk rows of font height plus 2. With a 12-unit font, row
-				' 3 lands at 175 + 3 × 14 = 217. Even rows are nudged down one more unit.
-				y2 = xColStart + xk * (printFont.GetHeight(ev.Graphics) + 2)
+				' Row position is 175 plus pageLine rows of font height plus 2. With a 12-unit
+				' font, row 3 lands at 175 + 3 × 14 = 217. Even rows are nudged down one more unit.
+				y2 = yStart + pageLine * (printFont.GetHeight(ev.Graphics) + 2)
 
-				Select Case xk Mod 2
+				Select Case pageLine Mod 2
 					Case Is = 0
 						y2 = y2 + 1
 				End Select
@@ -381,12 +381,12 @@ Partial Module Report
 					ft.Dispose()
 				Next
 
-				If lineCount = l Then
+				If lineCount = lastLineToPrint Then
 					lineCount += 1 'Increment the line counter.
 					Exit Do
 				End If
 
-				xk += 1 'Increment the page line counter.
+				pageLine += 1 'Increment the page line counter.
 				lineCount += 1 'Increment the report line counter.
 			Loop
 
@@ -701,10 +701,10 @@ Partial Module Report
 		Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As _
 		System.Drawing.Printing.PrintPageEventArgs)
 			' The PrintPage event is raised for each page to be printed.
-			Dim xk As Integer = 0 'Line counter on page
+			Dim pageLine As Integer = 0 'Line counter on page
 			Dim y2 As Single = 0
-			Dim l As Long
-			Dim xColStart As Single = 175
+			Dim lastLineToPrint As Long
+			Dim yStart As Single = 175
 			Dim line As String = Nothing
 			Dim linesOnPage As Single = 42
 			Dim rc As Integer 'Count of report lines.
@@ -713,7 +713,7 @@ Partial Module Report
 			rc = rpt.Count
 
 			PrintHeading(ev)
-			Do While xk < linesOnPage
+			Do While pageLine < linesOnPage
 				If lineCount > rc Then 'End of report
 					line = Nothing
 					Exit Do
@@ -724,9 +724,9 @@ Partial Module Report
 
 				RL = FormatPrintLine(line)
 
-				y2 = xColStart + xk * (printFont.GetHeight(ev.Graphics) + 2)
+				y2 = yStart + pageLine * (printFont.GetHeight(ev.Graphics) + 2)
 
-				Select Case xk Mod 2
+				Select Case pageLine Mod 2
 					Case Is = 0
 						y2 = y2 + 1
 				End Select
@@ -741,12 +741,12 @@ Partial Module Report
 					ft.Dispose()
 				Next
 
-				If lineCount = l Then
+				If lineCount = lastLineToPrint Then
 					lineCount += 1 'Increment the line counter.
 					Exit Do
 				End If
 
-				xk += 1 'Increment the page line counter.
+				pageLine += 1 'Increment the page line counter.
 				lineCount += 1 'Increment the report line counter.
 			Loop
 

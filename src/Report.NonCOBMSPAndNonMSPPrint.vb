@@ -189,17 +189,17 @@ Partial Module Report
             Dim i As Long
             Dim yPos As Single = 0
             Dim LinesPerPage As Single = 0
-            Dim f As Integer = 0
+            Dim rowCount As Integer = 0
             Dim pLine As PrintField
             Dim rLine As Collection
-            Dim line As Single = 175
+            Dim topMargin As Single = 175
             Dim lineStr As String = Nothing
             LinesPerPage = 42
-            ' f is read on every page, so the upper bound follows the current size of rpt.
-            f = rpt.Count
+            ' rowCount is read on every page, so the upper bound follows the current size of rpt.
+            rowCount = rpt.Count
             PrintHeading(ev)
             While count < LinesPerPage
-                If lineCount > f Then
+                If lineCount > rowCount Then
                     lineStr = Nothing
                     Exit While
                 End If
@@ -216,7 +216,7 @@ Partial Module Report
                 End If
                 ' Slot n is drawn at 175 + n * (font height + 2). With a height of 12, the first
                 ' claim (slot 1) sits at 189 and the second (slot 3) at 217.
-                yPos = line + count * (printFont.GetHeight(ev.Graphics) + 2)
+                yPos = topMargin + count * (printFont.GetHeight(ev.Graphics) + 2)
                 For Each pLine In rLine
                     ' Each field is drawn with the font, size and style carried on its own
                     ' PrintField. CInt rounds the size to a whole number.
@@ -235,7 +235,7 @@ Partial Module Report
 
             ' This runs before HasMorePages is set. A page that fills exactly on the last row
             ' still ends the document with its totals, instead of asking for one more page.
-            If lineCount > f Then
+            If lineCount > rowCount Then
                 lineStr = Nothing
                 PrintTotals(ev, yPos)
             End If
@@ -502,16 +502,16 @@ Partial Module Report
             Dim i As Long
             Dim yPos As Single = 0
             Dim LinesPerPage As Single = 0
-            Dim f As Integer = 0
+            Dim rowCount As Integer = 0
             Dim pLine As PrintField
             Dim rLine As Collection
-            Dim line As Single = 175
+            Dim topMargin As Single = 175
             Dim lineStr As String = Nothing
             LinesPerPage = 42
-            f = rpt.Count
+            rowCount = rpt.Count
             PrintHeading(ev)
             While count < LinesPerPage
-                If lineCount > f Then
+                If lineCount > rowCount Then
                     lineStr = Nothing
                     Exit While
                 End If
@@ -524,7 +524,7 @@ Partial Module Report
                 If rLine.Count > 1 Then
                     count += 1
                 End If
-                yPos = line + count * (printFont.GetHeight(ev.Graphics) + 2)
+                yPos = topMargin + count * (printFont.GetHeight(ev.Graphics) + 2)
                 For Each pLine In rLine
                     Dim newFont As New System.Drawing.Font(pLine.Font, CInt(pLine.FontSize), pLine.FontStyle)
                     ev.Graphics.DrawString(pLine.Value, newFont, Brushes.Black, pLine.XPos, yPos, New StringFormat())
@@ -541,7 +541,7 @@ Partial Module Report
 
             ' Checked before HasMorePages so that an exactly full last page still ends the
             ' document with its totals.
-            If lineCount > f Then
+            If lineCount > rowCount Then
                 lineStr = Nothing
                 PrintTotals(ev, yPos)
             End If
