@@ -928,19 +928,19 @@ Friend Class ClaimDetail
             ' All five claim remark codes are recorded under their own text as key, for the later
             ' summary; the first two also print on the NAME line.
             If Claim.RemarkCode1 <> "" Then
-                gcolDetailCodes.Add(CObj(Claim.RemarkCode1), Claim.RemarkCode1)
+                gcolDetailCodes.Add(Claim.RemarkCode1, Claim.RemarkCode1)
             End If
             If Claim.RemarkCode2 <> "" Then
-                gcolDetailCodes.Add(CObj(Claim.RemarkCode2), Claim.RemarkCode2)
+                gcolDetailCodes.Add(Claim.RemarkCode2, Claim.RemarkCode2)
             End If
             If Claim.RemarkCode3 <> "" Then
-                gcolDetailCodes.Add(CObj(Claim.RemarkCode3), Claim.RemarkCode3)
+                gcolDetailCodes.Add(Claim.RemarkCode3, Claim.RemarkCode3)
             End If
             If Claim.RemarkCode4 <> "" Then
-                gcolDetailCodes.Add(CObj(Claim.RemarkCode4), Claim.RemarkCode4)
+                gcolDetailCodes.Add(Claim.RemarkCode4, Claim.RemarkCode4)
             End If
             If Claim.RemarkCode5 <> "" Then
-                gcolDetailCodes.Add(CObj(Claim.RemarkCode5), Claim.RemarkCode5)
+                gcolDetailCodes.Add(Claim.RemarkCode5, Claim.RemarkCode5)
             End If
 
             'NAME:, MID:, ACNT:, ICN:, ASG:, MOA:, mvarRemarkCode1, mvarRemarkCode2
@@ -1046,12 +1046,12 @@ Friend Class ClaimDetail
                         For intIdx = 1 To .GroupCode.Count
                             If .GroupCode(intIdx) = "PR" Or .GroupCode(intIdx) = "CR" Then
                                 If .GroupReason(intIdx) <> "1" And .GroupReason(intIdx) <> "2" Then
-                                    gcolDetailCodes.Add(CObj(.GroupCode(intIdx) & "c"), CStr(.GroupCode(intIdx) & "c"))
-                                    gcolDetailCodes.Add(CObj(.GroupReason(intIdx)), CStr(.GroupReason(intIdx)))
+                                    gcolDetailCodes.Add(.GroupCode(intIdx) & "c", .GroupCode(intIdx) & "c")
+                                    gcolDetailCodes.Add(.GroupReason(intIdx), CStr(.GroupReason(intIdx)))
                                 End If
                             Else
-                                gcolDetailCodes.Add(CObj(.GroupCode(intIdx) & "c"), CStr(.GroupCode(intIdx) & "c"))
-                                gcolDetailCodes.Add(CObj(.GroupReason(intIdx)), CStr(.GroupReason(intIdx)))
+                                gcolDetailCodes.Add(.GroupCode(intIdx) & "c", .GroupCode(intIdx) & "c")
+                                gcolDetailCodes.Add(.GroupReason(intIdx), CStr(.GroupReason(intIdx)))
                             End If
                         Next
                     End If
@@ -1178,7 +1178,7 @@ Friend Class ClaimDetail
                         If mvarCOREBusScenario <> "" Then
                             'Insert first instance and sort for special cases
                             If gcolDetailCodes.Contains(mvarCOREBusScenario & "s") = False Then
-                                gcolDetailCodes.Add(CObj(mvarCOREBusScenario & "s"), mvarCOREBusScenario & "s")
+                                gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                             End If
                             scen1 = mvarCOREBusScenario.PadLeft(2, "0")
                         End If
@@ -1198,7 +1198,7 @@ Friend Class ClaimDetail
                             If mvarCOREBusScenario <> "" Then
                                 'Insert first instance and sort for special cases
                                 If gcolDetailCodes.Contains(mvarCOREBusScenario & "s") = False Then
-                                    gcolDetailCodes.Add(CObj(mvarCOREBusScenario & "s"), mvarCOREBusScenario & "s")
+                                    gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                                 End If
                                 scen2 = mvarCOREBusScenario.PadLeft(2, "0")
                             End If
@@ -1303,7 +1303,7 @@ Friend Class ClaimDetail
                             If mvarCOREBusScenario <> "" Then
                                 'Insert first instance and sort for special cases
                                 If gcolDetailCodes.Contains(mvarCOREBusScenario & "s") = False Then
-                                    gcolDetailCodes.Add(CObj(mvarCOREBusScenario & "s"), mvarCOREBusScenario & "s")
+                                    gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                                 End If
                                 mvarCOREBusScenario = mvarCOREBusScenario.PadLeft(2, "0")
                             End If
@@ -1359,12 +1359,12 @@ Friend Class ClaimDetail
 
                 ' Contains is checked first, so these keys are added only when new and the Add
                 ' here never meets a duplicate.
-                If gcolDetailCodes.Contains(CStr(.GroupCode(grpIdx) & "c")) = False Then
-                    gcolDetailCodes.Add(CObj(.GroupCode(grpIdx) & "c"), CStr(.GroupCode(grpIdx) & "c"))
+                If gcolDetailCodes.Contains(.GroupCode(grpIdx) & "c") = False Then
+                    gcolDetailCodes.Add(.GroupCode(grpIdx) & "c", .GroupCode(grpIdx) & "c")
                 End If
 
                 If gcolDetailCodes.Contains(CStr(.GroupReason(grpIdx))) = False Then
-                    gcolDetailCodes.Add(CObj(.GroupReason(grpIdx)), CStr(.GroupReason(grpIdx)))
+                    gcolDetailCodes.Add(.GroupReason(grpIdx), CStr(.GroupReason(grpIdx)))
                 End If
 
                 grpAmount = String.Format("{0:#######0.00}", .GroupReasonAmount(grpIdx))
@@ -1374,7 +1374,7 @@ Friend Class ClaimDetail
                 If grpScenario <> "" Then
                     'Insert first instance and sort for special cases
                     If gcolDetailCodes.Contains(grpScenario & "s") = False Then
-                        gcolDetailCodes.Add(CObj(grpScenario & "s"), grpScenario & "s")
+                        gcolDetailCodes.Add(grpScenario & "s", grpScenario & "s")
                     End If
                     grpScenario = grpScenario.PadLeft(2, "0")
                 End If
@@ -1517,7 +1517,7 @@ skipback:
                 If mvarCOREBusScenario <> "" Then
                     'Insert first instance and sort for special cases
                     If gcolDetailCodes.Contains(mvarCOREBusScenario & "s") = False Then
-                        gcolDetailCodes.Add(CObj(mvarCOREBusScenario & "s"), mvarCOREBusScenario & "s")
+                        gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                     End If
                     mvarCOREBusScenario = mvarCOREBusScenario.PadLeft(2, "0")
                 End If

@@ -157,7 +157,7 @@ Partial Module Report
         '==============================================================
         Dim RPTLINE As String
         Dim colLines As New Collection
-        Dim coltemp As New Collection
+        Dim colExport As New Collection
         ' Field delimiter; ExportLines turns every "*" into a comma.
         Dim xDelim As String = "*"
         Dim linecount As Long = 0
@@ -255,7 +255,7 @@ Partial Module Report
 
                 ' Five-digit sequence counting only the listed claims, so 7 gives "00007". Values
                 ' above 99999 print more digits.
-                RPTLINE = linecount.ToString("00000").ToString & xDelim ' PRV/L0
+                RPTLINE = linecount.ToString("00000") & xDelim ' PRV/L0
                 RPTLINE += c.PatientLastName & ", " & c.PatientFirstName & xDelim ' PRV/L1
 
                 RPTLINE += c.PatientControlNumber & xDelim ' PRV/L2
@@ -278,7 +278,7 @@ Partial Module Report
 
                 ' print the other adjustment second part
 
-                RPTLINE = linecount.ToString("00000").ToString & xDelim ' PRV/L0
+                RPTLINE = linecount.ToString("00000") & xDelim ' PRV/L0
                 RPTLINE += c.PatientLastName & ", " & c.PatientFirstName & xDelim ' PRV/L1
 
                 RPTLINE += c.PatientControlNumber & xDelim ' PRV/L2
@@ -292,7 +292,7 @@ Partial Module Report
                 RPTLINE += "Interest" ' PRV/L8
 
 
-                coltemp.Add(RPTLINE)
+                colExport.Add(RPTLINE)
 
             End If
         Next
@@ -394,7 +394,7 @@ Partial Module Report
         ' The export rows hold both amounts on one line and carry none of the summary rows or
         ' second-type rows.
         If export Then
-            Return coltemp
+            Return colExport
         Else
             Return colLines
         End If
