@@ -312,25 +312,25 @@ Module Search
         Dim strDay As String = CStr(Val(Mid(SD, 3, 2)))
         Dim strSDate As String
         If Not IsNumeric(SD) Then
-            Call DisplayErrorMsg(7)
+            Call DisplayErrorMsg(DateSearchFormats.MonthDayYear)
             Exit Sub
         End If
 
         If CDbl(strMonth) = 0 Or CDbl(strDay) = 0 Then
-            Call DisplayErrorMsg(7)
+            Call DisplayErrorMsg(DateSearchFormats.MonthDayYear)
             Exit Sub
         End If
 
         ' The length is taken before the slashes are stripped. Only 6 or 8 characters pass, which
         ' admits MMDDYY, MM/DD/YY and MMDDYYYY, while MM/DD/YYYY (10 characters) is rejected.
         If lenSD <> 6 And lenSD <> 8 Then
-            Call DisplayErrorMsg(7)
+            Call DisplayErrorMsg(DateSearchFormats.MonthDayYear)
             Exit Sub
         End If
 
         intPos = InStr(1, SD, "/")
         If intPos <> 0 And intPos <> 2 Then
-            Call DisplayErrorMsg(7)
+            Call DisplayErrorMsg(DateSearchFormats.MonthDayYear)
             Exit Sub
 
         End If
@@ -346,25 +346,24 @@ Module Search
 
         ' IsDate and CDate read the rebuilt text using the current culture's date order.
         If Not IsDate(SD) Then
-            Call DisplayErrorMsg(7)
+            Call DisplayErrorMsg(DateSearchFormats.MonthDayYear)
             Exit Sub
         End If
 
 
         'convert UserDate to Julian Date 
         UserDate = CDate(SD)
-        Dim Year As String
-        ' This builds a yyddd number. For 10 Feb 2024, day of year is 41, Year is "24", Julian
+        Dim strYear As String
+        ' This builds a yyddd number. For 10 Feb 2024, day of year is 41, strYear is "24", Julian
         ' pads to "041", and JDate becomes 24041.
-        Year = Format(UserDate, "yy")
+        strYear = Format(UserDate, "yy")
         Julian = Format(DatePart(DateInterval.DayOfYear, UserDate), "")
         Julian = Julian.PadLeft(3, "0"c)
 
-        Julian = Year & Julian
+        Julian = strYear & Julian
         'convert to Julian Date  
 
         JDate = CInt(Julian)
-        lenSD = Len(UserDate)
 
         'Process claims 
         gstrSearchCriteria = "Search Field  = Service Date (MM/DD/YY)" & _
@@ -445,7 +444,7 @@ Module Search
         Dim blnFound, blnFoundInClaim As Boolean
         Dim UserDate As String = String.Empty
         Dim DateFromField As String = String.Empty
-        Dim FromFileDate As String = String.Empty
+        Dim DateToField As String = String.Empty
         Dim FormattedDate As String = String.Empty
         Dim lngClaim, lngLine As Long
         Dim intFileYear As Integer
@@ -492,29 +491,29 @@ Module Search
                     ' The month is checked before the day, since the day limit depends on the
                     ' month.
                     If intMonth < 1 Or intMonth > 12 Then
-                        Call DisplayErrorMsg(4)
+                        Call DisplayErrorMsg(DateSearchFormats.Month)
                         Exit Sub
                     End If
                     If intDay < 1 Then
-                        Call DisplayErrorMsg(8)
+                        Call DisplayErrorMsg(DateSearchFormats.InvalidDay)
                         Exit Sub
                     Else
                         Select Case intMonth
                             Case 1, 3, 5, 7, 8, 10, 12
                                 If intDay > 31 Then
-                                    Call DisplayErrorMsg(8)
+                                    Call DisplayErrorMsg(DateSearchFormats.InvalidDay)
                                     Exit Sub
                                 End If
                             Case 2
                                 ' No year is entered in this format, so February accepts 29 in
                                 ' every case.
                                 If intDay > 29 Then
-                                    Call DisplayErrorMsg(8)
+                                    Call DisplayErrorMsg(DateSearchFormats.InvalidDay)
                                     Exit Sub
                                 End If
                             Case 4, 6, 9, 11
                                 If intDay > 30 Then
-                                    Call DisplayErrorMsg(8)
+                                    Call DisplayErrorMsg(DateSearchFormats.InvalidDay)
                                     Exit Sub
                                 End If
                         End Select
@@ -541,7 +540,7 @@ Module Search
                                              "     Search Value   = " & FormattedDate
                     Else
                         'call error routine display incorrect input msg 
-                        Call DisplayErrorMsg(3)
+                        Call DisplayErrorMsg(DateSearchFormats.MonthYear)
                         Exit Sub
                     End If
                 Else
@@ -565,7 +564,7 @@ Module Search
                                              "     Search Value   = " & FormattedDate
                     Else
                         'call error routine display incorrect input msg 
-                        Call DisplayErrorMsg(2)
+                        Call DisplayErrorMsg(DateSearchFormats.DayYear)
                         Exit Sub
                     End If
                 Else
@@ -587,7 +586,7 @@ Module Search
                                              "     Search Value   = " & FormattedDate
                     Else
                         'call error routine and display incorrect input msg 
-                        Call DisplayErrorMsg(4)
+                        Call DisplayErrorMsg(DateSearchFormats.Month)
                         Exit Sub
                     End If
                 Else
@@ -609,7 +608,7 @@ Module Search
 
                     Else
                         'call error routine and display incorrect input msg 
-                        Call DisplayErrorMsg(5)
+                        Call DisplayErrorMsg(DateSearchFormats.Day)
                         Exit Sub
                     End If
                 Else
@@ -649,27 +648,27 @@ Module Search
                         ' they give MonthDay "0315", MonthYear "03"+"24" = "0324", DayYear
                         ' "15"+"24" = "1524", Month "03", Day "15" and Year "24".
                         DateFromField = Right(ln.FromDate, 4)
-                        FromFileDate = Right(ln.ToDate, 4)
+                        DateToField = Right(ln.ToDate, 4)
                     Case DateSearchFormats.MonthYear
                         DateFromField = Mid(ln.FromDate, 5, 2) & Mid(ln.FromDate, 3, 2)
-                        FromFileDate = Mid(ln.ToDate, 5, 2) & Mid(ln.ToDate, 3, 2)
+                        DateToField = Mid(ln.ToDate, 5, 2) & Mid(ln.ToDate, 3, 2)
                     Case DateSearchFormats.DayYear
                         DateFromField = Right(ln.FromDate, 2) & Mid(ln.FromDate, 3, 2)
-                        FromFileDate = Right(ln.ToDate, 2) & Mid(ln.ToDate, 3, 2)
+                        DateToField = Right(ln.ToDate, 2) & Mid(ln.ToDate, 3, 2)
                     Case DateSearchFormats.Month
                         DateFromField = Mid(ln.FromDate, 5, 2)
-                        FromFileDate = Mid(ln.ToDate, 5, 2)
+                        DateToField = Mid(ln.ToDate, 5, 2)
                     Case DateSearchFormats.Day
                         DateFromField = Right(ln.FromDate, 2)
-                        FromFileDate = Right(ln.ToDate, 2)
+                        DateToField = Right(ln.ToDate, 2)
                     Case DateSearchFormats.Year
                         DateFromField = Mid(ln.FromDate, 3, 2)
-                        FromFileDate = Mid(ln.ToDate, 3, 2)
+                        DateToField = Mid(ln.ToDate, 3, 2)
                 End Select
 
                 ' FormattedDate is the entry's digits with slashes removed, so "03/15" becomes
                 ' "0315". A line matches when its from date or its to date gives the same slice.
-                If DateFromField = FormattedDate Or FromFileDate = FormattedDate Then
+                If DateFromField = FormattedDate Or DateToField = FormattedDate Then
                     srchResult = New SearchResult
                     Call GetHeaderLevelFields(clm, srchResult)
                     Call GetLineLevelFields(ln, srchResult)
@@ -681,7 +680,7 @@ Module Search
                     gcolSearchResults.Add(srchResult)
                     srchResult = Nothing
 
-                ElseIf FormattedDate >= DateFromField And FormattedDate <= FromFileDate Then
+                ElseIf FormattedDate >= DateFromField And FormattedDate <= DateToField Then
                     srchResult = New SearchResult
                     Call GetHeaderLevelFields(clm, srchResult)
                     Call GetLineLevelFields(ln, srchResult)
@@ -721,46 +720,46 @@ Module Search
 
         Dim strmsg As String
         Select Case m
-            Case 1
+            Case DateSearchFormats.MonthDay
                 strmsg = " Enter date in the following format: " & vbCrLf & vbCrLf & _
                 vbTab & " MM/DD  or  MMDD " & vbCrLf & vbCrLf & _
                 " Where MM = month number, DD = day of month" & vbCrLf & vbCrLf & _
                 " Valid values -  MM: (01-12)  DD: (01-31)" & vbCrLf
-            Case 3
+            Case DateSearchFormats.MonthYear
                 strmsg = " Enter date in the following format: " & vbCrLf & vbCrLf & _
               vbTab & " MM/YY  or  MMYY " & vbCrLf & vbCrLf & _
               " Where MM = month number, YY = 2 digit year" & vbCrLf & vbCrLf & _
               " Valid values - MM: (01-12)  YY: (00-99)" & vbCrLf
-            Case 2
+            Case DateSearchFormats.DayYear
                 strmsg = " Enter date in the following format: " & vbCrLf & vbCrLf & _
                 vbTab & " DD/YY  or  DDYY " & vbCrLf & vbCrLf & _
                 " Where DD = day of month, YY = 2 digit year" & vbCrLf & vbCrLf & _
                 " Valid values - DD: (01-31)  YY: (00-99)" & vbCrLf
-            Case 4
+            Case DateSearchFormats.Month
                 strmsg = " Enter month in the following format: " & vbCrLf & vbCrLf & _
                        vbTab & " MM " & vbCrLf & vbCrLf & _
                        " Where MM =  month number" & vbCrLf & vbCrLf & _
                        " Valid values - MM: (01-12)" & vbCrLf
-            Case 5
+            Case DateSearchFormats.Day
                 strmsg = " Enter day in the following format: " & vbCrLf & vbCrLf & _
                        vbTab & " DD " & vbCrLf & vbCrLf & _
                        " Where DD =  day of month " & vbCrLf & vbCrLf & _
                        " Valid values - DD: (01-31)" & vbCrLf
-            Case 6
+            Case DateSearchFormats.Year
                 strmsg = " Enter year in the following format: " & vbCrLf & vbCrLf & _
                        vbTab & " YY " & vbCrLf & vbCrLf & _
                        " Where YY = 2 digit year  (ex: 05  = 2005)" & vbCrLf & vbCrLf & _
                        " Valid values - YY: (00-99)" & vbCrLf
-            Case 7
+            Case DateSearchFormats.MonthDayYear
                 strmsg = " Enter date in the following format: " & vbCrLf & vbCrLf & _
                 vbTab & " MM/DD/YY  or  MMDDYY " & vbCrLf & vbCrLf & _
                 " Where MM = month number, DD = day of month, YY = year" & vbCrLf & vbCrLf & _
                 " Valid values -  MM: (01-12)  DD: (01-31)  YY: (00-99)" & vbCrLf
-            Case 8
+            Case DateSearchFormats.InvalidDay
                 strmsg = " The day value entered is not within range of " & _
                              "the number of days" & vbCrLf & _
                              " for the entered month."
-            Case 9
+            Case DateSearchFormats.InvalidMonth
                 strmsg = " The month value entered is invalid." & vbCrLf & _
                              " Valid values - (01-12)" & vbCrLf
             Case Else
@@ -1685,8 +1684,6 @@ Module Search
             .FromDate = l.FromDate
             .ToDate = l.ToDate
             .POS = l.PlaceOfService
-            .SubmittedAmt = CStr(l.BilledAmount)
-            .PaidAmount = CStr(l.PaidAmount)
             .SubmittedAmt = CStr(l.BilledAmount)
             .AllowedAmount = CStr(l.AllowedAmount)
 
