@@ -96,7 +96,7 @@ Module Module1
         Inherits PrintDocument
         Dim fntPrintFont As System.Drawing.Font
         Dim strText As String
-        Private q As Integer
+        Private intPosition As Integer
 
         Sub New(ByVal Text As String)
             strText = Text
@@ -128,8 +128,9 @@ Module Module1
             End Set
         End Property
         ''' <summary>
-        ''' q is the character offset reached in strText. Mid is 1-based, hence q + 1. MeasureString
-        ''' reports how many characters fit on this page, and q advances by that count.
+        ''' intPosition is the character offset reached in strText. Mid is 1-based, hence
+        ''' intPosition + 1. MeasureString reports how many characters fit on this page, and
+        ''' intPosition advances by that count.
         ''' </summary>
         Protected Overrides Sub OnPrintPage(ByVal ev As PrintPageEventArgs)
             MyBase.OnPrintPage(ev)
@@ -160,17 +161,17 @@ Module Module1
             intLinesPerPage = intHeight / Me.Font.Height
             newRect = New RectangleF(intLeftMargin, intTopMargin, intWidth, intHeight)
             strFormat = New StringFormat(StringFormatFlags.LineLimit)
-            ev.Graphics.MeasureString(Mid(strText, q + 1), Font, New SizeF(intWidth, intHeight), strFormat, intCharsToPrint, intLinesPrinted)
-            ev.Graphics.DrawString(Mid(strText, q + 1), Font, Brushes.Black, newRect, strFormat)
+            ev.Graphics.MeasureString(Mid(strText, intPosition + 1), Font, New SizeF(intWidth, intHeight), strFormat, intCharsToPrint, intLinesPrinted)
+            ev.Graphics.DrawString(Mid(strText, intPosition + 1), Font, Brushes.Black, newRect, strFormat)
 
-            q += intCharsToPrint
-            If q < strText.Length Then
+            intPosition += intCharsToPrint
+            If intPosition < strText.Length Then
                 ev.HasMorePages = True
             Else
                 ev.HasMorePages = False
                 'Setting marker to 0 ensures the next calling
                 'of print starts from the begining of the string
-                q = 0
+                intPosition = 0
             End If
         End Sub
         ''' <summary>
@@ -201,11 +202,11 @@ Module Module1
         LoadSupportFiles()
         ' Waits about two seconds on Timer (seconds since midnight) so the splash stays visible.
         ' Timer going back past the start means midnight passed, which also ends the wait.
-        Dim sngStartTime As Double = DateAndTime.Timer
-        Dim sngEndTime As Double = sngStartTime + 2
+        Dim dblStartTime As Double = DateAndTime.Timer
+        Dim dblEndTime As Double = dblStartTime + 2
         Do
             System.Threading.Thread.Sleep(50)
-        Loop Until DateAndTime.Timer >= sngEndTime Or DateAndTime.Timer < sngStartTime
+        Loop Until DateAndTime.Timer >= dblEndTime Or DateAndTime.Timer < dblStartTime
         sf.lblStatus.Text = "Loading X12N835 field data..."
         Application.DoEvents()
         ImportFile.LoadFieldData(gstrLoadedVersion, gcolFieldData)
@@ -342,12 +343,12 @@ Module Module1
         If SourceDate = "" Then
             Exit Function
         End If
-        Dim strCentury As String = Left(SourceDate, 4)
+        Dim strFullYear As String = Left(SourceDate, 4)
         strDay = Right(SourceDate, 2)
         Dim strMonth As String = Mid(SourceDate, 5, 2)
-        objDate = strMonth & "/" & strDay & "/" & strCentury
+        objDate = strMonth & "/" & strDay & "/" & strFullYear
 
-        strYear = Right(strCentury, 2)
+        strYear = Right(strFullYear, 2)
         strJulianDate = Format(DatePart(DateInterval.DayOfYear, objDate, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1), "")
         ' Pads the day of year to three digits so the year and day parts never run together.
         strJulianDate = strJulianDate.PadLeft(3, "0")
@@ -401,16 +402,6 @@ Module Module1
         ''' </summary>
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
             Dim returnVal As Integer = 0
-            Dim x1 As Integer
-            Dim y1 As Integer
-
-            If viewAscending = True Then
-                x1 = 1
-                y1 = -1
-            Else
-                x1 = -1
-                y1 = 1
-            End If
             Dim firstSub As New ListViewItem.ListViewSubItem
             Dim secondSub As New ListViewItem.ListViewSubItem
 
@@ -535,14 +526,14 @@ Module Module1
 
     Public Sub SortListView(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
         Dim clmno As Integer = e.Column
-        Dim sString As String
+        Dim strSortType As String
         Dim strOrder() As String
         Dim strCol() As String
         Dim lvw As ListView
 
         lvw = CType(sender, ListView)
         strCol = Split(lvw.Columns(clmno).Text, ControlChars.NullChar)
-        sString = strCol(1)
+        strSortType = strCol(1)
 
         Try
             ' Each column header's text holds the title, a null character and a sort-type code (S
@@ -573,7 +564,7 @@ Module Module1
         End Try
 
         ' An unknown type code leaves the current sorter in place, and Sort still runs with it.
-        Select Case sString
+        Select Case strSortType
             Case "S"
                 lvw.ListViewItemSorter = New ListViewItemComparer(e.Column)
             Case "D"

@@ -378,7 +378,7 @@ Friend Class ProviderSummary
         Dim coinsAmt As String
         Dim paidBene As String
         Dim interest As String
-        Dim reasonCode As String
+        Dim reasonCodeAmt As String
         Dim provADJAmt1 As String
         Dim provADJAmt2 As String
         Dim provADJAmt3 As String
@@ -419,7 +419,7 @@ Friend Class ProviderSummary
         paidBene = Space(19)
         interest = Space(19)
         offsetAmt = Space(19)
-        reasonCode = Space(19)
+        reasonCodeAmt = Space(19)
         paidAmt = Space(19)
         netPayAmt = Space(19)
         checkAmt = Space(19)
@@ -457,7 +457,7 @@ Friend Class ProviderSummary
         coinsAmt = String.Format(strFormat, m_CoInsuranceAmount)
         paidBene = String.Format(strFormat, m_PaidBeneAmount)
         interest = String.Format(strFormat, m_InterestAmount)
-        reasonCode = String.Format(strFormat, m_ReasonCodeAmount)
+        reasonCodeAmt = String.Format(strFormat, m_ReasonCodeAmount)
         offsetAmt = String.Format(strFormat, m_OffsetAmount)
         paidAmt = String.Format(strFormat, m_PaidProviderAmount)
         netPayAmt = String.Format(strFormat, m_NetPayAmount)
@@ -503,7 +503,7 @@ Friend Class ProviderSummary
         strLine = "                     BILLED AMOUNT                       : " & billedAmt.PadLeft(12)
         PrintSumm.Add(strLine)
 
-        strLine = "                     TOTAL REASON CODE ADJUSTMENT AMOUNT : " & reasonCode.PadLeft(12)
+        strLine = "                     TOTAL REASON CODE ADJUSTMENT AMOUNT : " & reasonCodeAmt.PadLeft(12)
         PrintSumm.Add(strLine)
 
         strLine = "                     TOTAL ALLOWED AMOUNT                : " & allowedAmt.PadLeft(12)
