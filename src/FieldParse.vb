@@ -62,13 +62,13 @@ Public Class FieldParse
    Public Sub ParseSegment(ByVal SegmentData As String, Optional ByVal LoopPresent As Boolean = True, Optional ByVal dataMode As Boolean = False)
       Dim achar As String
       Dim bchar As String
-      Dim [cchar] As String
+      Dim compDelim As String
       Dim i As Integer
       Dim j As Integer
       Dim fieldDelim As String
-      Dim sztmp As String
-      Dim tmp As String = String.Empty
-      Dim itmp As String = String.Empty
+      Dim segDelim As String
+      Dim compPart As String = String.Empty
+      Dim element As String = String.Empty
       Dim j2 As String
       Dim i2 As String
       Dim slen As Integer
@@ -83,24 +83,23 @@ Public Class FieldParse
 
       If gbDefaultDelims Then
          fieldDelim = "*"
-         sztmp = "~"
-         [cchar] = ">"
+         segDelim = "~"
+         compDelim = ">"
       Else
          fieldDelim = gstrFieldDelim
-         sztmp = gstrSegDelim
-         [cchar] = gstrCompDelim
+         segDelim = gstrSegDelim
+         compDelim = gstrCompDelim
       End If
-      Dim segData As String = SegmentData
-      slen = Len(segData)
+      slen = Len(SegmentData)
       j = 0
       For i = 1 To slen
 
-         achar = Mid$(segData, i, 1)
+         achar = Mid$(SegmentData, i, 1)
          ' Chr(30) ends an element just like the field and segment delimiters.
-         If achar = fieldDelim Or achar = sztmp Or achar = Chr(30) Then
+         If achar = fieldDelim Or achar = segDelim Or achar = Chr(30) Then
             j = j + 1
             If j = 1 Then
-               segmentName = itmp
+               segmentName = element
             Else
                Try
                   Dim cPoint As String = segmentName & String.Format("{0:0000}", j - 1)
@@ -111,9 +110,9 @@ Public Class FieldParse
                      Dim l As Integer
                      Dim k As Integer
                      l = 0
-                     For k = 1 To Len(itmp)
-                        bchar = Mid(itmp, k, 1)
-                        If bchar = [cchar] Then
+                     For k = 1 To Len(element)
+                        bchar = Mid(element, k, 1)
+                        If bchar = compDelim Then
                            'increment the composite counter
                            l = l + 1
                            'key it
@@ -125,29 +124,29 @@ Public Class FieldParse
                            i2 = l
                            i2 = i2.PadLeft(2, "0"c)
                            Me.m_CompFieldID = segmentName & j2 & i2
-                           Me.m_CompFields.Add(tmp, Me.m_CompFieldID)
-                           tmp = ""
+                           Me.m_CompFields.Add(compPart, Me.m_CompFieldID)
+                           compPart = ""
                         Else
-                           tmp = tmp & bchar
+                           compPart = compPart & bchar
                         End If
                      Next k
                      ' The text after the last separator closes the composite, so a field with no
                      ' separator still becomes part 01.
                      l = l + 1
                      Me.m_CompFieldID = segmentName & String.Format("{0:00}", j - 1) & String.Format("{0:00}", l)
-                     Me.m_CompFields.Add(tmp, Me.m_CompFieldID)
-                     tmp = ""
+                     Me.m_CompFields.Add(compPart, Me.m_CompFieldID)
+                     compPart = ""
                   End If
                Catch ex As Exception
                End Try
                Me.m_FieldID = segmentName & String.Format("{0:0000}", j - 1)
                ' The collections are never cleared. Parsing a second segment with the same name on
                ' this instance throws a duplicate-key error here.
-               Me.m_Fields.Add(itmp, Me.m_FieldID)
+               Me.m_Fields.Add(element, Me.m_FieldID)
             End If
-            itmp = ""
+            element = ""
          Else
-            itmp = itmp & achar
+            element = element & achar
          End If
       Next i
       ' The segment name is the text before the first delimiter, and stays empty if there is none.

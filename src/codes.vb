@@ -36,7 +36,6 @@ Module Codes
 
       tstr = Space(30720)
       ins = Len(tstr)
-      outs = 0
       outs = GetPrivateProfileString(lpSectionName, lpKeyName, Defaultvalue, tstr, ins, inifile)
       ' The buffer is always trimmed to the count, so a missing or empty key yields an empty string.
       tstr = Left$(tstr, outs)
@@ -56,11 +55,10 @@ Module Codes
    ''' </summary>
    Public Function ProfileGetSection(ByVal sectionName As String, ByVal inifile As String) As String
       Dim ins As Integer
-      Dim tstr As String = Space(5000)
+      Dim tstr As String
       Dim outs As Long
       tstr = Space(30720)
       ins = Len(tstr)
-      outs = 0
       outs = GetPrivateProfileSection(sectionName, tstr, ins, inifile)
       If outs > 0 Then
          Return tstr
@@ -108,7 +106,6 @@ Module Codes
       Dim lpBufSize As Integer = UNIVERSAL_NAME_BUFFER_SIZE
       Dim result As Integer
       Dim lpBuf As String = String.Empty
-      lpBufSize = UNIVERSAL_NAME_BUFFER_SIZE
 
       result = WNetGetUniversalName(p, UNIVERSAL_NAME_INFO_LEVEL, lpBuf, lpBufSize)
 
