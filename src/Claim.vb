@@ -758,17 +758,6 @@ Class Claim
         Dim strThisGroup As String
         Dim objLine As Ln
         Dim intClaimLine As Integer
-        Dim strThisProvider As String
-
-        If mvarPerformingProvider > "" Then
-            strThisProvider = mvarPerformingProvider
-        ElseIf mvarNPI > "" Then
-            strThisProvider = mvarNPI
-        ElseIf r.ProviderNumber > "" Then
-            strThisProvider = r.ProviderNumber
-        ElseIf r.NPI > "" Then
-            strThisProvider = r.NPI
-        End If
 
         ' A fixed carriage return and line feed pair, so every line of the report ends the same
         ' way whatever the caller's default is.

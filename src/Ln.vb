@@ -383,7 +383,7 @@ Class Ln
         Dim DumpLine As String = String.Empty
         Dim nl As String
         Dim c As Integer
-        Dim placeHolder As String
+        Dim strThisGroup As String
         Dim strRenderingProvider As String
         strRenderingProvider = String.Empty
         ' Falls back in a fixed order: line NPI, line performing provider, claim NPI, claim legacy
@@ -435,14 +435,14 @@ Class Ln
         ' the amount and quantity collections. Collection indexes start at 1, and c counts up from
         ' 0 before each read. Both collections need at least as many items as mvarGroupNReason, in
         ' the same order, or Item(c) throws.
-        For Each placeHolder In mvarGroupNReason
+        For Each strThisGroup In mvarGroupNReason
             c = c + 1
             ' The code label is padded to 6 characters, and amount and quantity are each padded to
             ' 11. Longer values are not cut, so they shift the columns. The leading "#" digits
             ' drop a zero integer part: 12.5 prints "12.50", 0.5 prints ".50", 0 prints ".00". A
             ' quantity of 2 prints "2.000". Items that are not numeric ignore the format and print
             ' as they are.
-            DumpLine = DumpLine & "                                   : " & (placeHolder).PadRight(6) & "= " & String.Format("{0:########.00}", mvarGroupReasonAmount.Item(c)).PadLeft(11) & "  " & String.Format("{0:#######.000}", mvarGroupReasonQty.Item(c)).PadLeft(11) & nl
+            DumpLine = DumpLine & "                                   : " & strThisGroup.PadRight(6) & "= " & String.Format("{0:########.00}", mvarGroupReasonAmount.Item(c)).PadLeft(11) & "  " & String.Format("{0:#######.000}", mvarGroupReasonQty.Item(c)).PadLeft(11) & nl
         Next
         Return DumpLine
     End Function
