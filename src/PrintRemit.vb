@@ -1851,9 +1851,9 @@ Class PrintRemit
 
     Private Function BuildDetailLine2(ByVal groupcodes As Collection, ByVal l As Ln, ByVal SvcCnt As String) As String
         With l
-            Dim pound As String
+            Dim ServiceCount As String
             Dim retLine As String
-            Dim incMsg As String = String.Empty
+            Dim rmks As String = String.Empty
 
             Dim RefCount As Integer
 
@@ -1875,25 +1875,25 @@ Class PrintRemit
                     Catch ex As Exception
 
                     End Try
-                    incMsg &= tmp & " "
+                    rmks &= tmp & " "
                 Next
-                remarks = incMsg
+                remarks = rmks
             End If
 
             ' The original count is shown only when it is present and differs from SvcCnt.
             If .OrigNumberOfServices > "" AndAlso FormatNumber(.OrigNumberOfServices, 3, , , TriState.False) <> Trim(SvcCnt) Then
-                pound = FormatNumber(.OrigNumberOfServices, 3, , , TriState.False)
-                pound = String.Format("{0:######0.000}", pound)
-                pound = pound.PadLeft(11)
+                ServiceCount = FormatNumber(.OrigNumberOfServices, 3, , , TriState.False)
+                ServiceCount = String.Format("{0:######0.000}", ServiceCount)
+                ServiceCount = ServiceCount.PadLeft(11)
             Else
-                pound = ""
+                ServiceCount = ""
             End If
 
-            Dim tmpproc As String
+            Dim proccode As String
             If .DownCdProcedure = Nothing Then
-                tmpproc = ""
+                proccode = ""
             Else
-                tmpproc = Left(.DownCdProcedure, 11)
+                proccode = Left(.DownCdProcedure, 11)
             End If
             Dim GroupReasonCode As String = ""
             mvarReasonCodeAmount = ""
@@ -1933,13 +1933,13 @@ Class PrintRemit
 
             ' With no remarks, no original count, no downcoded procedure and no adjustment, the
             ' row is dropped entirely.
-            If pound = "" And tmpproc = "" And GroupReasonCode = "" And remarks = "" Then
+            If ServiceCount = "" And proccode = "" And GroupReasonCode = "" And remarks = "" Then
                 Return ""
             Else
                 ' Column widths 33 + 8 + 11 + 4 + 11 + 5 add up to 72, so the first adjustment
                 ' starts at column 72. That is the same column as the Space(72) adjustment rows in
                 ' RemitPrintDetail.
-                retLine = remarks.PadRight(33) & "        " & pound.PadLeft(11) & "    " & tmpproc.PadRight(11) & "     " & GroupReasonCode.PadRight(8) & " " & mvarReasonCodeAmount.PadLeft(12) & " " & mvarReasonCodeQty.PadLeft(12) & "  " & mvarCOREBusScenario
+                retLine = remarks.PadRight(33) & "        " & ServiceCount.PadLeft(11) & "    " & proccode.PadRight(11) & "     " & GroupReasonCode.PadRight(8) & " " & mvarReasonCodeAmount.PadLeft(12) & " " & mvarReasonCodeQty.PadLeft(12) & "  " & mvarCOREBusScenario
                 Return retLine
             End If
         End With
@@ -2020,12 +2020,12 @@ Class PrintRemit
         Dim pageSize As New System.Drawing.Printing.PageSettings
         Dim printFont As New Font("Courier New", 7, FontStyle.Bold)
         Dim topOfPage, leftMargin As Integer
-        Dim vbNewPage As String
+        Dim strNewPage As String
         Dim availableWidth, availableHeight As Integer
 
         pageSize.Margins = New Margins(50, 50, 50, 50)
 
-        vbNewPage = "NEWPAGE"
+        strNewPage = "NEWPAGE"
 
         availableHeight = (pageSize.PaperSize.Height - (pageSize.Margins.Top + pageSize.Margins.Bottom))
         availableWidth = (pageSize.PaperSize.Width - (pageSize.Margins.Left + pageSize.Margins.Right))
@@ -2052,7 +2052,7 @@ Class PrintRemit
             End If
             ' Print each line of the report.
             myPrintLine = Lines.Item(n)
-            If Left(myPrintLine, Len(vbNewPage)) = vbNewPage Then
+            If Left(myPrintLine, Len(strNewPage)) = strNewPage Then
                 n += 1 'go to the next line
                 Exit While 'done with this page
             Else
