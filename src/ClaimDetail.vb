@@ -1147,16 +1147,16 @@ Friend Class ClaimDetail
                         DetailLine = ""
                     End If
 
-                    Dim codes1 As String = ""
-                    Dim codes2 As String = ""
+                    Dim Adj2Code As String = ""
+                    Dim Adj3Code As String = ""
                     Dim cntl As String = ""
-                    Dim scen1 As String = ""
-                    Dim scen2 As String = ""
+                    Dim Adj2Scenario As String = ""
+                    Dim Adj3Scenario As String = ""
                     Dim hcpi As String = ""
-                    Dim grp1General As String = ""
-                    Dim grp2General As String = ""
-                    Dim service1 As String = ""
-                    Dim service2 As String = ""
+                    Dim Adj2Amount As String = ""
+                    Dim Adj3Amount As String = ""
+                    Dim Adj2Qty As String = ""
+                    Dim Adj3Qty As String = ""
 
                     ' The second and third printable adjustments share the CNTL/HCPI lines; the
                     ' first one was already placed by BuildDetailLine2.
@@ -1164,13 +1164,13 @@ Friend Class ClaimDetail
 
                         mvarGroupReasonCode = .GroupCode(groupcodes(2)) & "-" & .GroupReason(groupcodes(2))
                         mvarGroupReasonCode = Microsoft.VisualBasic.Left(mvarGroupReasonCode.PadRight(8), 8)
-                        codes1 = mvarGroupReasonCode
+                        Adj2Code = mvarGroupReasonCode
 
                         mvarReasonCodeAmount = String.Format("{0:#######0.00}", .GroupReasonAmount(CInt(groupcodes(2)))).PadLeft(12)
-                        grp1General = mvarReasonCodeAmount
+                        Adj2Amount = mvarReasonCodeAmount
                         mvarReasonCodeQty = String.Format("{0:######0.000}", .GroupReasonQty(CInt(groupcodes(2))))
                         mvarReasonCodeQty = FormatNumber(mvarReasonCodeQty, 3, , , TriState.False)
-                        service1 = mvarReasonCodeQty.PadLeft(12)
+                        Adj2Qty = mvarReasonCodeQty.PadLeft(12)
 
                         ' A non-empty scenario is recorded once with an "s" suffix and printed as
                         ' two digits, so "3" becomes "03".
@@ -1180,19 +1180,19 @@ Friend Class ClaimDetail
                             If gcolDetailCodes.Contains(mvarCOREBusScenario & "s") = False Then
                                 gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                             End If
-                            scen1 = mvarCOREBusScenario.PadLeft(2, "0")
+                            Adj2Scenario = mvarCOREBusScenario.PadLeft(2, "0")
                         End If
 
                         If groupcodes.Count > 2 Then
                             mvarGroupReasonCode = .GroupCode(groupcodes(3)) & "-" & .GroupReason(groupcodes(3))
                             mvarGroupReasonCode = Microsoft.VisualBasic.Left(mvarGroupReasonCode.PadRight(8), 8)
-                            codes2 = mvarGroupReasonCode
+                            Adj3Code = mvarGroupReasonCode
 
                             mvarReasonCodeAmount = String.Format("{0:#######0.00}", .GroupReasonAmount(CInt(groupcodes(3)))).PadLeft(12)
-                            grp2General = mvarReasonCodeAmount
+                            Adj3Amount = mvarReasonCodeAmount
                             mvarReasonCodeQty = String.Format("{0:######0.000}", .GroupReasonQty(CInt(groupcodes(3))))
                             mvarReasonCodeQty = FormatNumber(mvarReasonCodeQty, 3, , , TriState.False)
-                            service2 = mvarReasonCodeQty.PadLeft(12)
+                            Adj3Qty = mvarReasonCodeQty.PadLeft(12)
 
                             mvarCOREBusScenario = Codes.GetBusinessScenario(.GroupReason(groupcodes(3)), "Scenario")
                             If mvarCOREBusScenario <> "" Then
@@ -1200,7 +1200,7 @@ Friend Class ClaimDetail
                                 If gcolDetailCodes.Contains(mvarCOREBusScenario & "s") = False Then
                                     gcolDetailCodes.Add(mvarCOREBusScenario & "s", mvarCOREBusScenario & "s")
                                 End If
-                                scen2 = mvarCOREBusScenario.PadLeft(2, "0")
+                                Adj3Scenario = mvarCOREBusScenario.PadLeft(2, "0")
                             End If
                         End If
 
@@ -1231,19 +1231,19 @@ Friend Class ClaimDetail
                     End If
 
                     ' In VB, comparing a String to Nothing with = or <> treats Nothing as "", so
-                    ' unset and empty both count as absent. codes2 is set only when codes1 is, so
-                    ' no branch has to handle codes2 without codes1.
-                    If cntl = Nothing And hcpi = Nothing And codes1 = Nothing Then
+                    ' unset and empty both count as absent. Adj3Code is set only when Adj2Code is,
+                    ' so no branch has to handle Adj3Code without Adj2Code.
+                    If cntl = Nothing And hcpi = Nothing And Adj2Code = Nothing Then
                         DetailLine = ""
                     Else
-                        If cntl = Nothing And codes1 = Nothing Then
+                        If cntl = Nothing And Adj2Code = Nothing Then
                             If hcpi <> Nothing Then
                                 DetailLine = hcpi
                                 DetailLines.Add(DetailLine)
                             End If
                         End If
 
-                        If cntl <> Nothing And codes1 = Nothing Then
+                        If cntl <> Nothing And Adj2Code = Nothing Then
                             DetailLine = cntl
                             DetailLines.Add(DetailLine)
 
@@ -1253,37 +1253,37 @@ Friend Class ClaimDetail
                             End If
                         End If
 
-                        If cntl <> Nothing And codes1 <> Nothing Then
-                            DetailLine = cntl & codes1 & " " & grp1General & " " & service1 & "  " & scen1
+                        If cntl <> Nothing And Adj2Code <> Nothing Then
+                            DetailLine = cntl & Adj2Code & " " & Adj2Amount & " " & Adj2Qty & "  " & Adj2Scenario
                             DetailLines.Add(DetailLine)
 
                             'Try to place the HCPI first.
-                            If hcpi = Nothing And codes2 = Nothing Then
+                            If hcpi = Nothing And Adj3Code = Nothing Then
                                 DetailLine = ""
-                            ElseIf hcpi <> Nothing And codes2 = Nothing Then
+                            ElseIf hcpi <> Nothing And Adj3Code = Nothing Then
                                 DetailLine = hcpi
                                 DetailLines.Add(DetailLine)
-                            ElseIf hcpi = Nothing And codes2 <> Nothing Then
-                                DetailLine = Microsoft.VisualBasic.Space(72) & codes2 & " " & grp2General & " " & service2 & "  " & scen2
+                            ElseIf hcpi = Nothing And Adj3Code <> Nothing Then
+                                DetailLine = Microsoft.VisualBasic.Space(72) & Adj3Code & " " & Adj3Amount & " " & Adj3Qty & "  " & Adj3Scenario
                                 DetailLines.Add(DetailLine)
-                            ElseIf hcpi <> Nothing And codes2 <> Nothing Then
-                                DetailLine = hcpi & codes2 & " " & grp2General & " " & service2 & "  " & scen2
+                            ElseIf hcpi <> Nothing And Adj3Code <> Nothing Then
+                                DetailLine = hcpi & Adj3Code & " " & Adj3Amount & " " & Adj3Qty & "  " & Adj3Scenario
                                 DetailLines.Add(DetailLine)
                             End If
 
                         End If
 
-                        If cntl = Nothing And codes1 <> Nothing Then
+                        If cntl = Nothing And Adj2Code <> Nothing Then
                             If hcpi = Nothing Then
-                                DetailLine = Microsoft.VisualBasic.Space(72) & codes1 & " " & grp1General & " " & service1 & "  " & scen1
+                                DetailLine = Microsoft.VisualBasic.Space(72) & Adj2Code & " " & Adj2Amount & " " & Adj2Qty & "  " & Adj2Scenario
                                 DetailLines.Add(DetailLine)
                             ElseIf hcpi <> Nothing Then
-                                DetailLine = hcpi & codes1 & " " & grp1General & " " & service1 & "  " & scen1
+                                DetailLine = hcpi & Adj2Code & " " & Adj2Amount & " " & Adj2Qty & "  " & Adj2Scenario
                                 DetailLines.Add(DetailLine)
                             End If
 
-                            If codes2 <> Nothing Then
-                                DetailLine = Microsoft.VisualBasic.Space(72) & codes2 & " " & grp2General & " " & service2 & "  " & scen2
+                            If Adj3Code <> Nothing Then
+                                DetailLine = Microsoft.VisualBasic.Space(72) & Adj3Code & " " & Adj3Amount & " " & Adj3Qty & "  " & Adj3Scenario
                                 DetailLines.Add(DetailLine)
                             End If
                         End If
