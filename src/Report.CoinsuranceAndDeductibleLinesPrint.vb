@@ -56,22 +56,22 @@ Partial Module Report
       Dim loopCount As Integer = 0
       Dim endLine As Long
       Dim line As String
-      Dim infields As Integer
+      Dim rowCount As Integer
       ' A topmargin of 175 puts the first row just below the column heading, which PrintHeading
       ' draws at y 160.
       Dim topmargin As Single = 175
-      Dim printheight As Single = 0
+      Dim linesPerPage As Single = 0
       Dim ypos2 As Single = 0
       line = Nothing
-      printheight = 42
+      linesPerPage = 42
       ' rpt is a VB Collection, which is indexed from 1. That is why lineCount starts at 1 and is
       ' compared with Count.
-      infields = rpt.Count
+      rowCount = rpt.Count
       PrintHeading(ev)
       ' lineCount is a field, not a local, so each PrintPage call picks up at the first line not
       ' yet printed.
-      Do While loopCount < printheight
-       If lineCount > infields Then
+      Do While loopCount < linesPerPage
+       If lineCount > rowCount Then
         line = Nothing
         Exit Do
        Else
@@ -117,7 +117,7 @@ Partial Module Report
       ' When the last line lands on the final row, the loop ends by row count with line still set.
       ' Clearing it here keeps HasMorePages False, so no blank page follows, and the totals print
       ' on this page.
-      If lineCount > infields Then
+      If lineCount > rowCount Then
        line = Nothing
 
        ' ypos2 is the y of the last row drawn. With an empty rpt no row is drawn, ypos2 stays 0
@@ -447,16 +447,16 @@ SkipLine:
       Dim loopCount As Integer = 0
       Dim endLine As Long
       Dim line As String
-      Dim infields As Integer
+      Dim rowCount As Integer
       Dim topmargin As Single = 175
-      Dim printheight As Single = 0
+      Dim linesPerPage As Single = 0
       Dim ypos2 As Single = 0
       line = Nothing
-      printheight = 42
-      infields = rpt.Count
+      linesPerPage = 42
+      rowCount = rpt.Count
       PrintHeading(ev)
-      Do While loopCount < printheight
-       If lineCount > infields Then
+      Do While loopCount < linesPerPage
+       If lineCount > rowCount Then
         line = Nothing
         Exit Do
        Else
@@ -497,7 +497,7 @@ SkipLine:
 
       ' Clearing line here stops an extra blank page when the last line fills the final row, as in
       ' the coinsurance report.
-      If lineCount > infields Then
+      If lineCount > rowCount Then
        line = Nothing
        PrintTotals(ev, ypos2)
       End If
@@ -803,18 +803,18 @@ SkipLine:
       Dim loopCount As Integer = 0
       Dim endLine As Long
       Dim line As String
-      Dim infields As Integer
+      Dim rowCount As Integer
       Dim topmargin As Single = 175
-      Dim printheight As Single = 0
+      Dim linesPerPage As Single = 0
       Dim ypos2 As Single = 0
       line = Nothing
-      printheight = 42
-      infields = rpt.Count
+      linesPerPage = 42
+      rowCount = rpt.Count
       PrintHeading(ev)
       ' Pages follow the coinsurance rules: 42 rows per page, the position kept in lineCount
       ' between calls, and totals after the last line.
-      Do While loopCount < printheight
-       If lineCount > infields Then
+      Do While loopCount < linesPerPage
+       If lineCount > rowCount Then
         line = Nothing
         Exit Do
        Else
@@ -854,7 +854,7 @@ SkipLine:
        lineCount = lineCount + 1
       Loop
 
-      If lineCount > infields Then
+      If lineCount > rowCount Then
        line = Nothing
 
        PrintTotals(ev, ypos2)

@@ -175,34 +175,34 @@ Partial Module Report
 
         End Function
         Private Sub PrintHeading(ByVal ev As PrintPageEventArgs)
-            Dim ff As Font = New Font("Tahoma", 10, FontStyle.Bold)
-            Dim dr As Font = New Font("Tahoma", 8, FontStyle.Regular)
-            Dim lbl As Font = New Font("Courier New", 8, FontStyle.Italic)
-            Dim val As Font = New Font("Courier New", 8, FontStyle.Bold)
-            Dim print As Font = New Font("Courier New", 8, FontStyle.Regular)
+            Dim titleFont As Font = New Font("Tahoma", 10, FontStyle.Bold)
+            Dim dateFont As Font = New Font("Tahoma", 8, FontStyle.Regular)
+            Dim italicFont As Font = New Font("Courier New", 8, FontStyle.Italic)
+            Dim labelFont As Font = New Font("Courier New", 8, FontStyle.Bold)
+            Dim valueFont As Font = New Font("Courier New", 8, FontStyle.Regular)
 
             Dim txt As String
-            Dim xpos As Integer
-            Dim xpos2 As Integer
+            Dim valueX As Integer
+            Dim labelX As Integer
             Dim ypos As Single = 5
 
             txt = "Other Adjustments Report"
-            ev.Graphics.DrawString(txt, ff, Brushes.Black, 460, ypos, New StringFormat())
+            ev.Graphics.DrawString(txt, titleFont, Brushes.Black, 460, ypos, New StringFormat())
 
             txt = "Generated: " & Now
-            ev.Graphics.DrawString(txt, dr, Brushes.Black, 470, 25, New StringFormat())
+            ev.Graphics.DrawString(txt, dateFont, Brushes.Black, 470, 25, New StringFormat())
 
-            xpos2 = 5
-            xpos = 100
+            labelX = 5
+            valueX = 100
 
             txt = "Carrier: "
-            ev.Graphics.DrawString(txt, val, Brushes.Black, xpos2, 50, New StringFormat())
+            ev.Graphics.DrawString(txt, labelFont, Brushes.Black, labelX, 50, New StringFormat())
 
             txt = r.CarrierName
-            ev.Graphics.DrawString(txt, print, Brushes.Black, xpos, 50, New StringFormat())
+            ev.Graphics.DrawString(txt, valueFont, Brushes.Black, valueX, 50, New StringFormat())
 
             txt = "Payee #:"
-            ev.Graphics.DrawString(txt, val, Brushes.Black, xpos2, 70, New StringFormat())
+            ev.Graphics.DrawString(txt, labelFont, Brushes.Black, labelX, 70, New StringFormat())
 
             'NPI values cannot be duplicated in the system, if we have NPI use in place
             'of Medicaid
@@ -212,36 +212,36 @@ Partial Module Report
             Else
                 txt = r.ProviderNumber
             End If
-            ev.Graphics.DrawString(txt, print, Brushes.Black, xpos, 70, New StringFormat())
+            ev.Graphics.DrawString(txt, valueFont, Brushes.Black, valueX, 70, New StringFormat())
 
             txt = "Payee Name:"
-            ev.Graphics.DrawString(txt, val, Brushes.Black, xpos2, 90, New StringFormat())
+            ev.Graphics.DrawString(txt, labelFont, Brushes.Black, labelX, 90, New StringFormat())
 
             txt = r.ProviderName
-            ev.Graphics.DrawString(txt, print, Brushes.Black, xpos, 90, New StringFormat())
+            ev.Graphics.DrawString(txt, valueFont, Brushes.Black, valueX, 90, New StringFormat())
 
             txt = "Chk Date:"
-            ev.Graphics.DrawString(txt, val, Brushes.Black, xpos2, 110, New StringFormat())
+            ev.Graphics.DrawString(txt, labelFont, Brushes.Black, labelX, 110, New StringFormat())
 
             txt = FormatANSIDate(r.CheckDate)
-            ev.Graphics.DrawString(txt, print, Brushes.Black, xpos, 110, New StringFormat())
+            ev.Graphics.DrawString(txt, valueFont, Brushes.Black, valueX, 110, New StringFormat())
 
             txt = "Chk/EFT #:"
-            ev.Graphics.DrawString(txt, val, Brushes.Black, xpos2, 130, New StringFormat())
+            ev.Graphics.DrawString(txt, labelFont, Brushes.Black, labelX, 130, New StringFormat())
 
             txt = r.TraceNumber
-            ev.Graphics.DrawString(txt, print, Brushes.Black, xpos, 130, New StringFormat())
+            ev.Graphics.DrawString(txt, valueFont, Brushes.Black, valueX, 130, New StringFormat())
 
             ' The spacing inside this string lines the titles up with the field x positions used
             ' in FormatPrintLine.
             txt = "Seq#     Name                         ACNT#                  MID           ICN                 Adjustment        Description"
-            ev.Graphics.DrawString(txt, val, Brushes.Black, 105, 160, New StringFormat())
+            ev.Graphics.DrawString(txt, labelFont, Brushes.Black, 105, 160, New StringFormat())
 
-            ff.Dispose()
-            dr.Dispose()
-            lbl.Dispose()
-            val.Dispose()
-            print.Dispose()
+            titleFont.Dispose()
+            dateFont.Dispose()
+            italicFont.Dispose()
+            labelFont.Dispose()
+            valueFont.Dispose()
         End Sub
         Private Sub PrintTotals(ByVal ev As PrintPageEventArgs, ByVal ypos As Single)
             Dim ff As Font = New Font("Courier New", 8, FontStyle.Bold)
