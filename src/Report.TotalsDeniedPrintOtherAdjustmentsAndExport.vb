@@ -59,10 +59,9 @@ Partial Module Report
         '========================================================================
         '========================================================================
         Private Sub pd_PrintPage(ByVal sender As System.Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDoc.PrintPage
-            Dim ctl As Integer
+            Dim pageLine As Integer
             Dim lastlinetoprint As Long
 
-            Dim xinc As Single
             Dim st As String
             Dim yval As Single
             Dim ystart As Single
@@ -78,8 +77,7 @@ Partial Module Report
             '--------------------------------------
             ' begin printing at the top of the page
             '--------------------------------------
-            ctl = 0 ' starting line to print
-            xinc = 10 ' starting horizontal position
+            pageLine = 0 ' starting line to print
             ystart = 175 ' starting vertical position
             st = vbNullString
             ' A page holds 42 rows below the heading.
@@ -87,7 +85,7 @@ Partial Module Report
             maxlines = rpt.Count()
 
             PrintHeading(ev) '------------------------ Start page heading
-            Do While ctl < linesPerPage
+            Do While pageLine < linesPerPage
 
                 ' The Collection is 1-based, so once lineCount passes rpt.Count every item has
                 ' been drawn.
@@ -103,10 +101,10 @@ Partial Module Report
 
                 ' Each row takes the font height plus 2 units. With a height of 12, row 3 sits at
                 ' 175 + 3 * 14 = 217.
-                yval = ystart + (ctl * (printFont.GetHeight(ev.Graphics) + 2))
+                yval = ystart + (pageLine * (printFont.GetHeight(ev.Graphics) + 2))
 
                 ' Even rows are nudged down one unit.
-                If ctl Mod 2 = 0 Then
+                If pageLine Mod 2 = 0 Then
                     yval = yval + 1
                 End If
                 '------------------------------------------
@@ -126,7 +124,7 @@ Partial Module Report
                     lineCount += 1
                     Exit Do
                 Else  ' increment counter and loop back
-                    ctl = ctl + 1
+                    pageLine = pageLine + 1
                     lineCount += 1
                 End If
             Loop
