@@ -17,11 +17,11 @@ Partial Public Class frmDelete
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Delete.Click
+    Private Sub Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Delete.Click
         Dim intIdx As Integer
         Dim i As Integer
         Dim intcount As Integer
-        Dim strMsg As String = String.Empty
+        Dim strFile As String = String.Empty
 
         If MsgBox(" Click  'OK'  to delete the selected IMPORTED files OR 'Cancel' to keep them.", MsgBoxStyle.OkCancel, "Confirm Delete") = MsgBoxResult.Ok Then
 
@@ -47,11 +47,11 @@ Partial Public Class frmDelete
                 ' list beforehand keeps the checks from changing while DoEvents runs.
                 For i = 0 To intcount - 1
                     intIdx = lvwDelete.CheckedIndices(i)
-                    strMsg = lvwDelete.Items(intIdx).SubItems(RL_FILE_NAME).Text
+                    strFile = lvwDelete.Items(intIdx).SubItems(RL_FILE_NAME).Text
                     ' The file name is appended with no separator, so gstrDataPath must end with
                     ' one. Column 9 holds the name, the same column shown as "Filename is" in the
                     ' help text.
-                    File.Delete(gstrDataPath & strMsg)
+                    File.Delete(gstrDataPath & strFile)
                     ProgressBar1.Increment(1)
                     ' Lets the progress bar repaint between deletes.
                     Application.DoEvents()
@@ -60,10 +60,10 @@ Partial Public Class frmDelete
                 Panel4.Visible = False
 
             Catch oEx As Exception
-                ' strMsg holds the name of the file that failed, or is empty if the failure came
+                ' strFile holds the name of the file that failed, or is empty if the failure came
                 ' before the loop. Files deleted before the failure stay deleted.
                 MsgBox("Encountered an error during delete. " & vbCrLf & _
-                        "Import file   : " & strMsg & vbCrLf & _
+                        "Import file   : " & strFile & vbCrLf & _
                         "Source folder : " & gstrDataPath & vbCrLf & _
                         "Location: {frmDelete:Delete_Click}" & vbCrLf & _
                         "Message : " & oEx.Message, MsgBoxStyle.OkOnly, Nothing)
