@@ -65,7 +65,6 @@ Public Class ColumnInformation
         Me.m_Field = Field
         Me.m_Width = Width
         Me.m_Alignment = Alignment
-        Me.m_HdrAlignment = HdrAlignment
     End Sub
     Public Property Field() As String
         Get
