@@ -1092,10 +1092,10 @@ Module map
         gcolCodes.Remove("1")
         gcolCodes.Remove("2")
         Dim intCodeCount As Integer = gcolCodes.Count
-        ' astrCodes is declared with upper bound intCodeCount, so it has intCodeCount + 1 slots and slot 0 is
-        ' never filled. Array.Sort puts that Nothing first, which leaves the codes in slots 1 to
-        ' intCodeCount. For example, three codes give four slots: after the sort, slot 0 is Nothing and
-        ' slots 1 to 3 hold the codes in order.
+        ' astrCodes is declared with upper bound intCodeCount, so it has intCodeCount + 1 slots and
+        ' slot 0 is never filled. Array.Sort puts that Nothing first, which leaves the codes in
+        ' slots 1 to intCodeCount. For example, three codes give four slots: after the sort, slot 0
+        ' is Nothing and slots 1 to 3 hold the codes in order.
         Dim astrCodes(intCodeCount) As String
         For Each s As String In gcolCodes
             t = t + 1
